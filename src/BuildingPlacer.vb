@@ -23,12 +23,12 @@ Module BuildingPlacer
         ' Types with no mesh branch below, such as GuardPost, keep this builder mesh.
         GameWorld.Objects(index).Mesh = EngineContext.Scene.CreateMeshBuilder()
 
-        GameWorld.Objects(index).Selected = False
+        GameWorld.Objects(index).IsSelected = False
         ' tribe also indexes ObjectManager._labelNames below, so it must be a valid index there as
         ' well as a faction value.
-        GameWorld.Objects(index).Tribe = CType(tribe, EngineContext.FollowerFaction)
+        GameWorld.Objects(index).Owner = tribe
         GameWorld.Objects(index).ObjectClass = ObjectManager.E_ObjectClass.OT_Buildings
-        GameWorld.Objects(index).ObjectType = buildingType
+        GameWorld.Objects(index).ModelType = buildingType
 
         ' Small, medium and large huts use the same "buildings" mesh and scale, and the Select
         ' below gives all three the same 3x3 footprint.
@@ -205,7 +205,7 @@ Module BuildingPlacer
 
         ' This must run after the Select because it reads Width and Depth set there. BalloonHut
         ' has no case, so its tile, size and position are not set in this method.
-        GameWorld.OccupyTiles(index, tileX, tileZ, GameWorld.Objects(index).Width, GameWorld.Objects(index).Depth)
+        GameWorld.OccupyCells(index, tileX, tileZ, GameWorld.Objects(index).Width, GameWorld.Objects(index).Depth)
 
         ' These render settings apply to every building type and share the "trees" material.
         GameWorld.Objects(index).Mesh.SetBlendingMode(MTV3D65.CONST_TV_BLENDINGMODE.TV_BLEND_ALPHA)
@@ -215,7 +215,7 @@ Module BuildingPlacer
         ' Normals are computed once the final mesh has been chosen and scaled.
         GameWorld.Objects(index).Mesh.ComputeNormals()
 
-        My.Forms.MainForm.ObjectListBox.Items.Add("Building " & index & " - Type: " & buildingType.ToString() & " - Tribe: " & CStr(tribe))
+        My.Forms.fmain.ListBox1.Items.Add("Building " & index & " - Type: " & buildingType.ToString() & " - Tribe: " & CStr(tribe))
 
     End Sub
 End Module

@@ -54,7 +54,7 @@ Module FollowerSprites
         Dim t As Integer
         t = ObjectManager.AllocateSlot()
         GameWorld.Objects(t).TileX = xt
-        GameWorld.Objects(t).TileY = yt
+        GameWorld.Objects(t).TileZ = yt
         ' Wildmen use one shared texture whatever the owner; any type not tested below leaves o at
         ' 0.
         If newtyp = ObjectManager.E_FollowerTypes.Wildman Then
@@ -93,7 +93,7 @@ Module FollowerSprites
         GameWorld.Objects(t).Facing = False
 
         ' A Brave of owner 1 in slot 5 at tile 10, 20 is listed as "(5): Brave 1 10 20".
-        My.Forms.frmObjects.ObjectList.Items.Add("(" + CStr(t) + ")" + ": " + newtyp.ToString + " " + CStr(newowner) + " " + CStr(xt) + " " + CStr(yt))
+        My.Forms.fmain.ListBox1.Items.Add("(" + CStr(t) + ")" + ": " + newtyp.ToString + " " + CStr(newowner) + " " + CStr(xt) + " " + CStr(yt))
     End Function
 
 End Module

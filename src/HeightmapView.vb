@@ -22,7 +22,7 @@ Public NotInheritable Class HeightmapView
     End Sub
 
     Sub ReloadHeights()
-        Map = GameWorld.Heights
+        Map = GameWorld.HeightMap
     End Sub
 
     ''' <summary>
@@ -57,7 +57,7 @@ Public NotInheritable Class HeightmapView
                 Next
             Next
         End If
-        My.Forms.frmMain.MapPicture.Image = mapBitmap
+        My.Forms.BlockEditorForm.MapPicture.Image = mapBitmap
     End Sub
 
     'Reading a Box of Tiles
@@ -84,7 +84,7 @@ Public NotInheritable Class HeightmapView
                 End If
             Next
         Next
-        My.Forms.frmMain.SelectionPicture.Image = sf
+        My.Forms.BlockEditorForm.SelectionPicture.Image = sf
     End Sub
 
     Sub ClearSelection(ByVal x As Integer, ByVal y As Integer, ByVal ox As Integer, ByVal oy As Integer)
@@ -129,7 +129,7 @@ Public NotInheritable Class HeightmapView
         ' Mit is replaced only after the loop, because flipping in place would overwrite cells
         ' before they are read.
         Mit = result
-        My.Forms.frmMain.SelectionPicture.Image = sf
+        My.Forms.BlockEditorForm.SelectionPicture.Image = sf
 
     End Sub
 
@@ -159,7 +159,7 @@ Public NotInheritable Class HeightmapView
             Next
         Next
         Mit = result
-        My.Forms.frmMain.SelectionPicture.Image = sf
+        My.Forms.BlockEditorForm.SelectionPicture.Image = sf
 
     End Sub
 
@@ -211,7 +211,7 @@ Public NotInheritable Class HeightmapView
             Next
         End If
         Mit = result
-        My.Forms.frmMain.SelectionPicture.Image = sf
+        My.Forms.BlockEditorForm.SelectionPicture.Image = sf
     End Sub
 
     ''' <summary>
@@ -252,9 +252,9 @@ Public NotInheritable Class HeightmapView
 
     Sub ApplyToMap()
         ' Heights are stored before the refreshes so both refresh calls see the edited map.
-        GameWorld.Heights = Map
-        GameWorld.RefreshTerrain(0, 0)
-        GameWorld.RefreshTerrain(0, 0, -1, -1) 'put texture on terrain
+        GameWorld.HeightMap = Map
+        GameWorld.UpdateHeightmap(0, 0, -1, -1)
+        GameWorld.RefreshLandscape(0, 0, -1, -1) 'put texture on terrain
     End Sub
 
 

@@ -822,7 +822,7 @@ NextCell:
         mSceneryCount = 0
         mObjectsPlaced = 0
 
-        If Not My.Forms.MainForm.KeepLandOption.Checked Then
+        If Not My.Forms.fmain.CheckBox1.Checked Then
             Dim x As Integer, y As Integer
             For x = 0 To 127
                 For y = 0 To 127
@@ -949,7 +949,7 @@ NextCell:
                     Case StringResolver.DecodeString(1445699895)
                         ' With KeepLandOption checked, the current world heights are copied in
                         ' instead. copyY runs to 128, so both arrays need index 128.
-                        If Not My.Forms.MainForm.KeepLandOption.Checked Then
+                        If Not My.Forms.fmain.CheckBox1.Checked Then
                             ParseParams(Mid(mCurrentLine, 8), lineNo)
                             LogText &= StringResolver.DecodeString(1445699880)
                             For counter = 1 To CInt(mParams(1, 0))
@@ -959,7 +959,7 @@ NextCell:
                             LogText &= StringResolver.DecodeString(1445700044)
                             For copyX = 0 To 127
                                 For copyY = 0 To 128
-                                    Cells(copyX, copyY) = GameWorld.Heights(copyX, copyY)
+                                    Cells(copyX, copyY) = GameWorld.HeightMap(copyX, copyY)
                                 Next copyY
                             Next copyX
                         End If
@@ -985,7 +985,7 @@ NextCell:
                         End If
                     Case StringResolver.DecodeString(1445699979)
                         ParseParams(Mid(mCurrentLine, 8), lineNo)
-                        If Not My.Forms.MainForm.KeepLandOption.Checked Then
+                        If Not My.Forms.fmain.CheckBox1.Checked Then
                             LogText &= StringResolver.DecodeString(1445700028)
                             For counter = 1 To CInt(mParams(1, 0))
                                 SmoothLand(1)

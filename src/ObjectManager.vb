@@ -465,37 +465,37 @@ Partial Friend Module ObjectManager
             GameWorld.Objects(index).Mesh.ShowBoundingBox(True)
             ' The class combo's item positions must equal the E_ObjectClass values, including the
             ' jump from 8 to 10. UpdateTypeSel is given the class before cmbType's index is set.
-            My.Forms.frmMainWnd.cmbClass.SelectedIndex = GameWorld.Objects(index).ObjectClass
-            My.Forms.frmMainWnd.UpdateTypeSel(GameWorld.Objects(index).ObjectClass)
+            My.Forms.fmain.PortComboBox.SelectedIndex = GameWorld.Objects(index).ObjectClass
+            My.Forms.fmain.UpdateTypeSel(GameWorld.Objects(index).ObjectClass)
             ' Model types start at 1 and the combo starts at 0.
-            My.Forms.frmMainWnd.cmbType.SelectedIndex = GameWorld.Objects(index).ModelType - 1
-            My.Forms.frmMainWnd.cmbOwner.SelectedIndex = GameWorld.Objects(index).Owner
+            My.Forms.fmain.ServerComboBox.SelectedIndex = GameWorld.Objects(index).ModelType - 1
+            My.Forms.fmain.EncryptionComboBox.SelectedIndex = GameWorld.Objects(index).Owner
 
             ' 6 is E_GeneralTypes.Trigger, the type AddGeneralObject gives. Only these objects
             ' carry the occupant list and general parameters.
             If GameWorld.Objects(index).ObjectClass = E_ObjectClass.OT_General And GameWorld.Objects(index).ModelType = 6 Then
-                My.Forms.frmMainWnd.lstOccupants.Items.Clear()
+                My.Forms.fmain.MessageListBox.Items.Clear()
                 For slot = 0 To 9
                     ' Occupant value 0 marks an empty entry.
                     If GameWorld.Objects(index).Occupants(slot) <> 0 Then
-                        My.Forms.frmMainWnd.lstOccupants.Items.Add(GameWorld.Objects(index).Occupants(slot))
+                        My.Forms.fmain.MessageListBox.Items.Add(GameWorld.Objects(index).Occupants(slot))
                     End If
                 Next
-                My.Forms.frmMainWnd.txtParamB.Text = CStr(GameWorld.Objects(index).GeneralParamB)
-                My.Forms.frmMainWnd.txtParamC.Text = CStr(GameWorld.Objects(index).GeneralParamC)
-                My.Forms.frmMainWnd.txtParamD.Text = CStr(GameWorld.Objects(index).GeneralParamD)
-                My.Forms.frmMainWnd.txtParamE.Text = CStr(GameWorld.Objects(index).GeneralParamE)
-                My.Forms.frmMainWnd.txtParamA.Text = CStr(GameWorld.Objects(index).GeneralParamA)
-                My.Forms.frmMainWnd.cmbKind.SelectedIndex = GameWorld.Objects(index).GeneralKind
+                My.Forms.fmain.PasswordTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamB)
+                My.Forms.fmain.HostTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamC)
+                My.Forms.fmain.CellRadiusTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamD)
+                My.Forms.fmain.InactiveTimeTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamE)
+                My.Forms.fmain.UserTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamA)
+                My.Forms.fmain.LanguageComboBox.SelectedIndex = GameWorld.Objects(index).GeneralKind
                 If GameWorld.Objects(index).GeneralFlagA Then
-                    My.Forms.frmMainWnd.chkFlagA.Checked = True
+                    My.Forms.fmain.PlayerOwnedCheckBox.Checked = True
                 Else
-                    My.Forms.frmMainWnd.chkFlagA.Checked = False
+                    My.Forms.fmain.PlayerOwnedCheckBox.Checked = False
                 End If
                 If GameWorld.Objects(index).GeneralFlagB Then
-                    My.Forms.frmMainWnd.chkFlagB.Checked = True
+                    My.Forms.fmain.StartInactiveCheckBox.Checked = True
                 Else
-                    My.Forms.frmMainWnd.chkFlagB.Checked = False
+                    My.Forms.fmain.StartInactiveCheckBox.Checked = False
                 End If
             End If
         End If
@@ -546,14 +546,14 @@ Partial Friend Module ObjectManager
         ' Only the first matching row is removed. Objects added by AddGeneralObject,
         ' AddSpellObject, AddEffectObject or InitObjectSlot have no row here, so nothing is
         ' removed for them.
-        For r As Integer = 0 To My.Forms.frmMainWnd.lstObjects.Items.Count - 1
-            entry = My.Forms.frmMainWnd.lstObjects.Items(r).ToString()
+        For r As Integer = 0 To My.Forms.fmain.ListBox1.Items.Count - 1
+            entry = My.Forms.fmain.ListBox1.Items(r).ToString()
             ' The text between the first marker and the closing marker must be the slot number
             ' exactly as CreateObject writes it into lstObjects. CInt throws on any other text, so
             ' the add format and this parse have to change together.
             entryIndex = CInt(entry.Substring(entry.IndexOf(StringResolver.DecodeString(1445692372)) + 1, entry.IndexOf(StringResolver.DecodeString(1445692364)) - entry.IndexOf(StringResolver.DecodeString(1445692372)) - 1))
             If entryIndex = index Then
-                My.Forms.frmMainWnd.lstObjects.Items.RemoveAt(r)
+                My.Forms.fmain.ListBox1.Items.RemoveAt(r)
                 Exit For
             End If
         Next
@@ -627,7 +627,7 @@ Partial Friend Module ObjectManager
         GameWorld.Objects(slot).PosZ = z
         GameWorld.Objects(slot).IsFree = False
 
-        My.Forms.frmMainWnd.lstObjects.Items.Add(StringResolver.DecodeString(1445692372) & CStr(slot) & StringResolver.DecodeString(1445695614) & objectClass.ToString() & StringResolver.DecodeString(1445696164) & modelType.ToString())
+        My.Forms.fmain.ListBox1.Items.Add(StringResolver.DecodeString(1445692372) & CStr(slot) & StringResolver.DecodeString(1445695614) & objectClass.ToString() & StringResolver.DecodeString(1445696164) & modelType.ToString())
         Return slot
     End Function
 
@@ -669,7 +669,7 @@ Partial Friend Module ObjectManager
         GameWorld.Objects(slot).GeneralParamB = paramB
         GameWorld.Objects(slot).GeneralFlagA = (flagA <> 0)
         GameWorld.Objects(slot).GeneralParamD = paramD
-        GameWorld.Objects(slot).GeneralKind = CType(kind, ObjectSubType)
+        GameWorld.Objects(slot).GeneralKind = kind
         GameWorld.Objects(slot).GeneralParamA = paramA
         GameWorld.Objects(slot).GeneralParamC = paramC
         GameWorld.Objects(slot).GeneralFlagB = (flagB <> 0)
@@ -730,7 +730,7 @@ Partial Friend Module ObjectManager
                 GameWorld.Objects(Selection.ObjectIndex).Occupants(k) = 0
                 ' The list's selected row must be the row for index; RemoveAt throws when
                 ' SelectedIndex is -1. Only the first matching entry is cleared.
-                My.Forms.frmMainWnd.lstOccupants.Items.RemoveAt(My.Forms.frmMainWnd.lstOccupants.SelectedIndex)
+                My.Forms.fmain.MessageListBox.Items.RemoveAt(My.Forms.fmain.MessageListBox.SelectedIndex)
                 Exit For
             End If
         Next
@@ -787,7 +787,7 @@ Partial Friend Module ObjectManager
                 GameWorld.Objects(k).ModelType = -1
             End If
         Next
-        My.Forms.frmMainWnd.lstObjects.Items.Clear()
+        My.Forms.fmain.ListBox1.Items.Clear()
     End Sub
 
     Public Sub SnapToLand(ByVal minX As Integer, ByVal minZ As Integer, ByVal maxX As Integer, ByVal maxZ As Integer)
@@ -866,6 +866,42 @@ Partial Friend Module ObjectManager
             Return Nothing
         End Try
         Return entries
+    End Function
+
+    ''' <summary>
+    ''' Places one object of the record's class and type for its owner through the call the code has
+    ''' for that class, and returns its slot. x and z are that call's own coordinates; general objects
+    ''' and discoveries take the record's kind, parameters, flags and occupants, buildings its angle as
+    ''' quarter turns, scenery its angle.
+    ''' </summary>
+    Public Function SpawnObject(ByVal record As GameWorld.ObjectRecord, ByVal x As Integer, ByVal z As Integer) As Integer
+        ' The Subs below take the first free slot, so freeing it again here gives them this one.
+        Dim slot As Integer = AllocateSlot()
+        GameWorld.Objects(slot).IsFree = True
+        Select Case record.ObjectClass
+            Case E_ObjectClass.OT_Followers
+                slot = FollowerSprites.CreateFollower(CType(record.ModelType, E_FollowerTypes), x, z, record.Owner, False, -1)
+            Case E_ObjectClass.OT_Buildings
+                BuildingPlacer.PlaceBuilding(CType(record.ModelType, E_BuildingTypes), x, z, record.Owner, CInt(record.Angle), True)
+            Case E_ObjectClass.OT_Scenery
+                slot = CreateObject(record.ObjectClass, record.ModelType, x, z, CInt(record.Angle))
+            Case Else
+                If record.ObjectClass = E_ObjectClass.OT_General And record.ModelType = 6 Then
+                    AddGeneralObject(x, z, record.GeneralKind, record.GeneralParamA, record.GeneralParamB, record.GeneralParamC, record.Occupants, record.GeneralParamD, If(record.GeneralFlagB, 1, 0), If(record.GeneralFlagA, 1, 0), record.GeneralParamE)
+                ElseIf record.ObjectClass = E_ObjectClass.OT_General And record.ModelType = 2 Then
+                    AddSpellObject(x, z, record.SpellParamA, record.SpellParamB, record.SpellParamC, record.SpellParamD, record.SpellParamE)
+                ElseIf record.ObjectClass = E_ObjectClass.OT_Effect Then
+                    AddEffectObject(CType(record.ModelType, E_EffectTypes), x, z, 0, 0, 0)
+                Else
+                    InitObjectSlot(record.ObjectClass, record.ModelType, x, z, CInt(record.Angle))
+                End If
+        End Select
+        GameWorld.Objects(slot).IsFree = False
+        GameWorld.Objects(slot).ObjectClass = record.ObjectClass
+        GameWorld.Objects(slot).ModelType = record.ModelType
+        GameWorld.Objects(slot).Owner = record.Owner
+        GameWorld.Objects(slot).Angle = record.Angle
+        Return slot
     End Function
 
 End Module

@@ -1,5 +1,11 @@
 Partial Public NotInheritable Class TerrainMapRenderer
 
+    Public Enum ToolMode
+        MirrorX
+        MirrorZ
+        MirrorXZ
+    End Enum
+
     Private previewImage As Bitmap
     Private mapImage As Bitmap
     Private heightBuffer As Single(,)
@@ -35,8 +41,8 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     previewImage.SetPixel(column, row, Color.FromArgb(255, CInt(height * 0.62), CInt(height * 0.42), CInt(height / 3.6)))
                     mapImage.SetPixel(column, row, Color.FromArgb(255, CInt(height * 0.62), CInt(height * 0.42), CInt(height / 3.6)))
                 Else
-                    previewImage.SetPixel(column, row, Color.FromArgb(255, 135, 155, GameWorld.RandomRange(156, 254)))
-                    mapImage.SetPixel(column, row, Color.FromArgb(255, 135, 155, GameWorld.RandomRange(156, 254)))
+                    previewImage.SetPixel(column, row, Color.FromArgb(255, 135, 155, GameWorld.RandomBetween(156, 254)))
+                    mapImage.SetPixel(column, row, Color.FromArgb(255, 135, 155, GameWorld.RandomBetween(156, 254)))
                 End If
             Next
         Next
@@ -110,7 +116,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                         If Not GameWorld.Objects(index).IsFree Then
                             ' 2048 world units is cell 128 at 16 units per cell, the midpoint;
                             ' objects past it are released and the rest are listed for copying.
-                            If GameWorld.Objects(index).Model.GetPosition().x > 2048 Then
+                            If GameWorld.Objects(index).Mesh.GetPosition().x > 2048 Then
                                 ObjectManager.ReleaseObject(index)
                             Else
                                 ReDim Preserve keptObjects(keptCount)
@@ -131,13 +137,13 @@ Partial Public NotInheritable Class TerrainMapRenderer
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Scenery Then
                                 ' Cell x is 256 minus position/16, e.g. x 1000 gives 62.5 and
                                 ' CInt(193.5) = 194, since CInt rounds halves to even.
-                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ObjectType, CInt(256.0F - GameWorld.Objects(keptObjects(index)).Model.GetPosition().x / 16.0F), CInt(GameWorld.Objects(keptObjects(index)).Model.GetPosition().z / 16.0F), 0)
+                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(256.0F - GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().x / 16.0F), CInt(GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().z / 16.0F), 0)
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
                                 ' Followers mirror PosX directly, without the /16 used for scenery
                                 ' model positions.
-                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ObjectType, ObjectManager.E_FollowerTypes), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosX), CInt(GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
+                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ModelType, ObjectManager.E_FollowerTypes), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosX), CInt(GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
                                 keptObjects(index) = -1
                             End If
                         End If
@@ -156,7 +162,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     Next
                     For index As Integer = 0 To ObjectManager.LastObjectIndex
                         If Not GameWorld.Objects(index).IsFree Then
-                            If GameWorld.Objects(index).Model.GetPosition().z > 2048 Then
+                            If GameWorld.Objects(index).Mesh.GetPosition().z > 2048 Then
                                 ObjectManager.ReleaseObject(index)
                             Else
                                 ReDim Preserve keptObjects(keptCount)
@@ -169,11 +175,11 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     For index As Integer = 0 To lastKept
                         If Not GameWorld.Objects(keptObjects(index)).IsFree Then
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Scenery Then
-                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ObjectType, CInt(GameWorld.Objects(keptObjects(index)).Model.GetPosition().x / 16.0F), CInt(256.0F - GameWorld.Objects(keptObjects(index)).Model.GetPosition().z / 16.0F), 0)
+                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().x / 16.0F), CInt(256.0F - GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().z / 16.0F), 0)
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
-                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ObjectType, ObjectManager.E_FollowerTypes), CInt(GameWorld.Objects(keptObjects(index)).PosX), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
+                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ModelType, ObjectManager.E_FollowerTypes), CInt(GameWorld.Objects(keptObjects(index)).PosX), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
                                 keptObjects(index) = -1
                             End If
                         End If
@@ -194,7 +200,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     Next
                     For index As Integer = 0 To ObjectManager.LastObjectIndex
                         If Not GameWorld.Objects(index).IsFree Then
-                            If GameWorld.Objects(index).Model.GetPosition().x > 2048 Then
+                            If GameWorld.Objects(index).Mesh.GetPosition().x > 2048 Then
                                 ObjectManager.ReleaseObject(index)
                             Else
                                 ReDim Preserve keptObjects(keptCount)
@@ -207,11 +213,11 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     For index As Integer = 0 To lastKept
                         If Not GameWorld.Objects(keptObjects(index)).IsFree Then
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Scenery Then
-                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ObjectType, CInt(256.0F - GameWorld.Objects(keptObjects(index)).Model.GetPosition().x / 16.0F), CInt(GameWorld.Objects(keptObjects(index)).Model.GetPosition().z / 16.0F), 0)
+                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(256.0F - GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().x / 16.0F), CInt(GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().z / 16.0F), 0)
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
-                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ObjectType, ObjectManager.E_FollowerTypes), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosX), CInt(GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
+                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ModelType, ObjectManager.E_FollowerTypes), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosX), CInt(GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
                                 keptObjects(index) = -1
                             End If
                         End If
@@ -232,7 +238,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     Next
                     For index As Integer = 0 To ObjectManager.LastObjectIndex
                         If Not GameWorld.Objects(index).IsFree Then
-                            If GameWorld.Objects(index).Model.GetPosition().z > 2048 Then
+                            If GameWorld.Objects(index).Mesh.GetPosition().z > 2048 Then
                                 ObjectManager.ReleaseObject(index)
                             Else
                                 ReDim Preserve keptObjects(keptCount)
@@ -245,11 +251,11 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     For index As Integer = 0 To lastKept
                         If Not GameWorld.Objects(keptObjects(index)).IsFree Then
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Scenery Then
-                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ObjectType, CInt(GameWorld.Objects(keptObjects(index)).Model.GetPosition().x / 16.0F), CInt(256.0F - GameWorld.Objects(keptObjects(index)).Model.GetPosition().z / 16.0F), 0)
+                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().x / 16.0F), CInt(256.0F - GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().z / 16.0F), 0)
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
-                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ObjectType, ObjectManager.E_FollowerTypes), CInt(GameWorld.Objects(keptObjects(index)).PosX), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
+                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ModelType, ObjectManager.E_FollowerTypes), CInt(GameWorld.Objects(keptObjects(index)).PosX), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
                                 keptObjects(index) = -1
                             End If
                         End If
@@ -285,11 +291,11 @@ Partial Public NotInheritable Class TerrainMapRenderer
                 If shade > 0 Then
                     overview.SetPixel(column, row, Color.FromArgb(255, CInt(shade * 0.62), CInt(shade * 0.42), CInt(shade / 3.6)))
                 Else
-                    overview.SetPixel(column, row, Color.FromArgb(255, 135, 155, GameWorld.RandomRange(156, 255)))
+                    overview.SetPixel(column, row, Color.FromArgb(255, 135, 155, GameWorld.RandomBetween(156, 255)))
                 End If
             Next
         Next
-        My.Forms.blockmgr.GetMapPictureBox().Image = overview
+        My.Forms.BlockEditorForm.GetMapPictureBox().Image = overview
     End Sub
 
     ''' <summary>

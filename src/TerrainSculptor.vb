@@ -378,7 +378,7 @@ Public NotInheritable Class TerrainSculptor
 
                     ' The hit only decides whether ground exists. The height itself comes from
                     ' Landscape.GetHeight at the sphere's x and z.
-                    spheres(index).Mesh.SetPosition(topPoint.x, GameWorld.Landscape.GetHeight(topPoint.x, topPoint.z), topPoint.z)
+                    spheres(index).Mesh.SetPosition(topPoint.x, GameWorld.Land.GetHeight(topPoint.x, topPoint.z), topPoint.z)
                 Else
                     spheres(index).Mesh.Enable(False)
                 End If
@@ -533,7 +533,7 @@ Public NotInheritable Class TerrainSculptor
                 ' weight 0.7 give 3.6 * 16 * 0.01 * 0.7 = 0.4032. It starts from the sphere's y,
                 ' which SnapSpheresToGround set from the landscape, not from a fresh GetHeight.
                 newHeight = spheres(index).Mesh.GetPosition().y + currentSpeed * EngineContext.Engine.AccurateTimeElapsed * 0.01F * spheres(index).Weight
-                GameWorld.Landscape.SetHeight(posX, posZ, newHeight)
+                GameWorld.Land.SetHeight(posX, posZ, newHeight)
 
                 ' This is the cell relative to the map offset, rounded to nearest by CInt. posX
                 ' 4160 with MapOffsetX 128 gives 130 - 128 = 2. A value below 0 gains 127 and a
@@ -558,7 +558,7 @@ Public NotInheritable Class TerrainSculptor
                 ' base) * 5 + 3. A height of 12.4 over a base of 10 stores 2.4 * 5 + 3 = 15.
                 ' BaseHeights takes the absolute cell (posX / 32), but HeightDeltas takes the cell
                 ' relative to MapOffsetX/Z. CShort throws OverflowException outside -32768..32767.
-                GameWorld.HeightDeltas(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
+                GameWorld.HeightMap(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
                 If posX > maxX Then
                     maxX = CInt(posX)
                 End If
@@ -571,7 +571,7 @@ Public NotInheritable Class TerrainSculptor
         ' The refresh region is built from the largest x and z among the edited spheres, with 374
         ' units on each side, in cells. maxX 4096 gives cells 116 to 140. Objects are re-seated
         ' within 74 units of the same corner.
-        GameWorld.UpdateRegion(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
+        GameWorld.RefreshLandscape(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
         ObjectManager.SnapToLand(maxX - 74, maxZ - 74, maxX + 74, maxZ + 74)
 
 
@@ -593,7 +593,7 @@ Public NotInheritable Class TerrainSculptor
                 posX = spheres(index).Mesh.GetPosition().x
                 posZ = spheres(index).Mesh.GetPosition().z
                 newHeight = spheres(index).Mesh.GetPosition().y - currentSpeed * EngineContext.Engine.AccurateTimeElapsed * 0.01F * spheres(index).Weight
-                GameWorld.Landscape.SetHeight(posX, posZ, newHeight)
+                GameWorld.Land.SetHeight(posX, posZ, newHeight)
 
                 Dim cellX As Integer = CInt(posX / 32.0F - GameWorld.MapOffsetX)
                 Dim cellZ As Integer = CInt(posZ / 32.0F - GameWorld.MapOffsetZ)
@@ -611,7 +611,7 @@ Public NotInheritable Class TerrainSculptor
                     cellZ = cellZ - 127
                 End If
 
-                GameWorld.HeightDeltas(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
+                GameWorld.HeightMap(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
                 If posX > maxX Then
                     maxX = CInt(posX)
                 End If
@@ -621,7 +621,7 @@ Public NotInheritable Class TerrainSculptor
             End If
 
         Next index
-        GameWorld.UpdateRegion(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
+        GameWorld.RefreshLandscape(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
         ObjectManager.SnapToLand(maxX - 74, maxZ - 74, maxX + 74, maxZ + 74)
 
     End Sub
@@ -641,8 +641,8 @@ Public NotInheritable Class TerrainSculptor
         For index = 0 To 24
             posX = spheres(index).Mesh.GetPosition().x
             posZ = spheres(index).Mesh.GetPosition().z
-            If GameWorld.Landscape.GetHeight(posX, posZ) > peak Then
-                peak = GameWorld.Landscape.GetHeight(posX, posZ)
+            If GameWorld.Land.GetHeight(posX, posZ) > peak Then
+                peak = GameWorld.Land.GetHeight(posX, posZ)
             End If
         Next index
 
@@ -661,7 +661,7 @@ Public NotInheritable Class TerrainSculptor
                 ' Every enabled sphere is set just under the peak, one weighted step below it.
                 ' Peak 20 with a step of 0.4 gives 19.6.
                 newHeight = currentFloodLevel - currentSpeed * EngineContext.Engine.AccurateTimeElapsed * 0.01F * spheres(sphereIndex).Weight
-                GameWorld.Landscape.SetHeight(posX, posZ, newHeight)
+                GameWorld.Land.SetHeight(posX, posZ, newHeight)
 
                 cellX = CInt(posX / 32.0F - GameWorld.MapOffsetX)
                 cellZ = CInt(posZ / 32.0F - GameWorld.MapOffsetZ)
@@ -679,7 +679,7 @@ Public NotInheritable Class TerrainSculptor
                     cellZ = cellZ - 127
                 End If
 
-                GameWorld.HeightDeltas(cellX, cellZ) = CShort((newHeight - currentSpeed * EngineContext.Engine.AccurateTimeElapsed * 0.01F * spheres(sphereIndex).Weight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
+                GameWorld.HeightMap(cellX, cellZ) = CShort((newHeight - currentSpeed * EngineContext.Engine.AccurateTimeElapsed * 0.01F * spheres(sphereIndex).Weight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
                 If posX > maxX Then
                     maxX = CInt(posX)
                 End If
@@ -690,7 +690,7 @@ Public NotInheritable Class TerrainSculptor
 
         Next sphereIndex
 
-        GameWorld.UpdateRegion(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
+        GameWorld.RefreshLandscape(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
         ObjectManager.SnapToLand(maxX - 74, maxZ - 74, maxX + 74, maxZ + 74)
 
     End Sub
@@ -712,7 +712,7 @@ Public NotInheritable Class TerrainSculptor
                 ' Draining ignores sphere weight and uses 0.001 instead of 0.01. Amount 2, speed
                 ' 3.6 and elapsed 16 lower each sphere by 2 * 3.6 * 16 * 0.001 = 0.1152.
                 newHeight = CSng(spheres(index).Mesh.GetPosition().y - amount * currentSpeed * EngineContext.Engine.AccurateTimeElapsed * 0.001)
-                GameWorld.Landscape.SetHeight(posX, posZ, newHeight)
+                GameWorld.Land.SetHeight(posX, posZ, newHeight)
 
                 Dim cellX As Integer = CInt(posX / 32.0F - GameWorld.MapOffsetX)
                 Dim cellZ As Integer = CInt(posZ / 32.0F - GameWorld.MapOffsetZ)
@@ -730,7 +730,7 @@ Public NotInheritable Class TerrainSculptor
                     cellZ = cellZ - 127
                 End If
 
-                GameWorld.HeightDeltas(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
+                GameWorld.HeightMap(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
                 If posX > maxX Then
                     maxX = CInt(posX)
                 End If
@@ -740,7 +740,7 @@ Public NotInheritable Class TerrainSculptor
             End If
         Next index
 
-        GameWorld.UpdateRegion(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
+        GameWorld.RefreshLandscape(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
         ObjectManager.SnapToLand(maxX - 74, maxZ - 74, maxX + 74, maxZ + 74)
 
     End Sub
@@ -799,8 +799,8 @@ Public NotInheritable Class TerrainSculptor
                     cellZ = cellZ - 127
                 End If
 
-                GameWorld.HeightDeltas(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
-                GameWorld.Landscape.SetHeight(posX, posZ, newHeight)
+                GameWorld.HeightMap(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
+                GameWorld.Land.SetHeight(posX, posZ, newHeight)
                 If posX > maxX Then
                     maxX = CInt(posX)
                 End If
@@ -811,7 +811,7 @@ Public NotInheritable Class TerrainSculptor
 
         Next sphereIndex
 
-        GameWorld.UpdateRegion(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
+        GameWorld.RefreshLandscape(CInt((maxX - 374) / 32), CInt((maxZ - 374) / 32), CInt((maxX + 374) / 32), CInt((maxZ + 374) / 32))
         ObjectManager.SnapToLand(maxX - 74, maxZ - 74, maxX + 74, maxZ + 74)
     End Sub
 

@@ -17,7 +17,6 @@ Partial Public Class fmain
     Friend WithEvents StatusPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents SecondTabPage As System.Windows.Forms.TabPage
     Friend WithEvents ThirdTabPage As System.Windows.Forms.TabPage
-    Friend WithEvents MainMenuStrip As System.Windows.Forms.MenuStrip
     Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpenMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FileSeparator As System.Windows.Forms.ToolStripSeparator

@@ -8,21 +8,21 @@ Partial Public Class fmain
 
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
     Friend WithEvents OptionsTabPage As System.Windows.Forms.TabPage
-    Friend WithEvents PlayerOwnedCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents CellRadiusText As System.Windows.Forms.TextBox
+    Friend WithEvents PlayerOwnedCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents CellRadiusTextBox As System.Windows.Forms.TextBox
     Friend WithEvents InactiveTimeLabel As System.Windows.Forms.Label
-    Friend WithEvents InactiveTimeText As System.Windows.Forms.TextBox
+    Friend WithEvents InactiveTimeTextBox As System.Windows.Forms.TextBox
     Friend WithEvents CellRadiusLabel As System.Windows.Forms.Label
-    Friend WithEvents StartInactiveCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents Group5 As System.Windows.Forms.GroupBox
+    Friend WithEvents StartInactiveCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents SettingsGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents ExtraTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ExtraLabel As System.Windows.Forms.Label
     Friend WithEvents PositionTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents DiscoveryInfoCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents DiscoveryInfoComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents DiscoveryLabel As System.Windows.Forms.Label
-    Friend WithEvents Label12 As System.Windows.Forms.Label
-    Friend WithEvents RandomTreeBrushCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents ModifySelButton As System.Windows.Forms.Button
+    Friend WithEvents PositionLabel As System.Windows.Forms.Label
+    Friend WithEvents RandomTreeBrushCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents ModifySelectionButton As System.Windows.Forms.Button
     Friend WithEvents ToolsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents BlockEditorMenuItem As System.Windows.Forms.ToolStripMenuItem
 
@@ -44,7 +44,7 @@ Partial Public Class fmain
         EngineContext.SetupFromClass()
     End Sub
 
-    Private Sub OpenMapFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenMapFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenMenuItem.Click
         OpenDialog.Filter = StringResolver.DecodeString(1445696657)
         OpenDialog.ShowDialog()
 
@@ -62,7 +62,7 @@ Partial Public Class fmain
         End If
     End Sub
 
-    Private Sub HandleTypeSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleTypeSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PortComboBox.SelectedIndexChanged
         UpdateTypeSel(PortComboBox.SelectedIndex)
     End Sub
 
@@ -112,31 +112,31 @@ Partial Public Class fmain
     End Sub
 
 
-    Private Sub HandleLimitChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleLimitChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ServerComboBox.SelectedIndexChanged
         ObjectManager.PendingCountB = CInt(ListItemHelper.GetSelectedId(ServerComboBox))
     End Sub
 
-    Private Sub HandleEnableUpdates(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleEnableUpdates(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
         InputHandler.IsBuildingPending = True
     End Sub
 
-    Private Sub BrowseLoadFile(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BrowseLoadFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click, ExitMenuItem.Click
 
         SaveDialog.ShowDialog()
 
         If SaveDialog.FileName <> String.Empty Then
-            Call GameWorld.LoadMapData(SaveDialog.FileName)
+            Call GameWorld.SaveMapData(SaveDialog.FileName)
         End If
 
 
     End Sub
 
-    Private Sub ResetTerrain(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        GameWorld.BlockData = Nothing
+    Private Sub ResetTerrain(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsMenuItem.Click
+        GameWorld.Objects = Nothing
         ' Leaves exactly one slot, index 0, so BlockData is never empty. Marking it destroyed
         ' makes bDestroyFlag checks, such as FlagGeneralObjectSelected, skip it.
-        ReDim GameWorld.BlockData(0)
-        GameWorld.BlockData(0).bDestroyFlag = True
+        ReDim GameWorld.Objects(0)
+        GameWorld.Objects(0).IsFree = True
         ObjectManager.LastObjectIndex = 0
 
         Dim X, Y As Integer
@@ -148,14 +148,14 @@ Partial Public Class fmain
         Next X
 
         ' One flush after the loop, not one per cell.
-        GameWorld.Terrain.FlushHeightChanges()
+        GameWorld.Land.FlushHeightChanges()
     End Sub
 
     ''' <summary>
     ''' End stops the process at once. FormClosed does not fire, so the pause in HandleFormClosed
     ''' does not run.
     ''' </summary>
-    Private Sub HandleExitClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleExitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpMenuItem.Click
         End
     End Sub
 
@@ -172,60 +172,60 @@ Partial Public Class fmain
         End If
     End Sub
 
-    Private Sub ApplyAdMode0Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Height)
+    Private Sub ApplyAdMode0Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.Click
+        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Point)
     End Sub
 
-    Private Sub ApplyAdMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Texture)
+    Private Sub ApplyAdMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OtherRadioButton.Click
+        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Small)
     End Sub
 
-    Private Sub ApplyAdMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Fog)
+    Private Sub ApplyAdMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DirectRadioButton.Click
+        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Medium)
     End Sub
 
-    Private Sub ApplyAdMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Light)
+    Private Sub ApplyAdMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.Click
+        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Large)
     End Sub
 
-    Private Sub ApplyAeMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Paste)
+    Private Sub ApplyAeMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.Click
+        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Soft)
     End Sub
 
-    Private Sub ApplyAeMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Draw)
+    Private Sub ApplyAeMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton6.Click
+        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Smooth)
     End Sub
 
-    Private Sub ApplyAeMode5Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Pick)
+    Private Sub ApplyAeMode5Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.Click
+        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Hard)
     End Sub
 
-    Private Sub ApplyAeMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Copy)
+    Private Sub ApplyAeMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.Click
+        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Hard)
     End Sub
 
-    Private Sub ApplyAfMode0Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.Circle)
-    End Sub
-
-    Private Sub ApplyAfMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyAfMode0Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartTlsRadioButton.Click
         EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.Square)
     End Sub
 
-    Private Sub ApplyAfMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.Cone)
+    Private Sub ApplyAfMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TlsRadioButton.Click
+        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.Cross)
     End Sub
 
-    Private Sub ApplyAfMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.Flat)
+    Private Sub ApplyAfMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SslRadioButton.Click
+        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.VerticalLine)
     End Sub
 
-    Private Sub ApplySliderScale(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyAfMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlainRadioButton.Click
+        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.HorizontalLine)
+    End Sub
+
+    Private Sub ApplySliderScale(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar1.Scroll
         ' Each slider step adds 0.2 to the speed. For example, a value of 7 gives 1.4.
         EngineContext.DialogState.SetSpeed(CSng(TrackBar1.Value * 0.2))
     End Sub
 
-    Private Sub RefreshToolPreview(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RefreshToolPreview(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Skips rendering while no cache exists yet.
         If TextureLoader.Cache IsNot Nothing Then
             TextureLoader.Cache.RenderMapImages()
@@ -236,27 +236,27 @@ Partial Public Class fmain
 
     End Sub
 
-    Private Sub SelectToolModeOneClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectToolModeOneClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton22.Click
         ' Each mode change is followed by a re-render so the preview matches the new mode.
-        TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.Modify
+        TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.MirrorZ
         TextureLoader.Cache.RenderMapImages()
     End Sub
 
-    Private Sub SelectToolModeZeroClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.Append
+    Private Sub SelectToolModeZeroClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton23.Click
+        TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.MirrorX
         TextureLoader.Cache.RenderMapImages()
     End Sub
 
-    Private Sub SelectToolModeTwoClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.Overwrite
+    Private Sub SelectToolModeTwoClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton21.Click
+        TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.MirrorXZ
         TextureLoader.Cache.RenderMapImages()
     End Sub
 
-    Private Sub ResetToolState(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ResetToolState(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         TextureLoader.Cache.RotateTerrain()
     End Sub
 
-    Private Sub LoadScriptFile(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadScriptFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         OpenDialog.Filter = StringResolver.DecodeString(1445696339)
         OpenDialog.ShowDialog()
 
@@ -282,7 +282,7 @@ Partial Public Class fmain
     ''' Every placed object is cleared before the script runs. The level is rebuilt from the
     ''' script's result, not merged with what was there.
     ''' </summary>
-    Private Sub RunScriptClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RunScriptClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         ObjectManager.ClearAllObjects()
 
         RefreshTimer.Enabled = True
@@ -293,7 +293,7 @@ Partial Public Class fmain
         System.Windows.Forms.Application.DoEvents()
 
         ' CInt throws InvalidCastException if ComboBox1 holds text that is not a number.
-        TextureLoader.Store.ProcessFile(CInt(ComboBox1.Text), _scriptSource, ScriptError, StatsText)
+        TextureLoader.Store.Generate(CInt(ComboBox1.Text), _scriptSource, ScriptError, StatsText)
 
         Button5.Enabled = True
         ' Cleared first so the box shows only this run's errors and stats.
@@ -305,10 +305,10 @@ Partial Public Class fmain
         ' Walks the full 128 x 128 cell grid, indices 0 to 127.
         For X = 0 To 127
             For Y = 0 To 127
-                If (TextureLoader.Store.Impact(X, Y) > 0) Then
+                If (TextureLoader.Store.Cells(X, Y) > 0) Then
                     ' A positive impact maps to impact / 5 + 3, rounded by CInt to the nearest
                     ' even on a tie. For example, 20 gives 7 and 12 gives 5.4, which becomes 5.
-                    GameWorld.HeightDifference(X, Y, CInt(TextureLoader.Store.Impact(X, Y) / 5 + 3))
+                    GameWorld.HeightDifference(X, Y, CInt(TextureLoader.Store.Cells(X, Y) / 5 + 3))
                 Else
                     ' Cells with zero or negative impact all get the same fixed -5.
                     GameWorld.HeightDifference(X, Y, -5)
@@ -323,16 +323,16 @@ Partial Public Class fmain
 
         ' Height changes are flushed once, after the whole grid is set, and before the map data is
         ' saved and reloaded.
-        GameWorld.Terrain.FlushHeightChanges()
-        GameWorld.SaveMapData(0, 0, -1, -1)
-        GameWorld.LoadMapData(0, 0, -1, -1)
+        GameWorld.Land.FlushHeightChanges()
+        GameWorld.UpdateHeightmap(0, 0, -1, -1)
+        GameWorld.RefreshLandscape(0, 0, -1, -1)
     End Sub
 
     Private Sub HandleRefreshTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
-        TextBox1.Text = TextureLoader.Store.TextStatus
+        TextBox1.Text = TextureLoader.Store.LogText
     End Sub
 
-    Private Sub SelectObjectIndex(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectObjectIndex(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
         Dim index As Integer = CInt(ListItemHelper.GetSelectedId(ListBox1))
         ObjectManager.Selection.ObjectIndex = index
         ObjectManager.SelectObject(index)
@@ -345,7 +345,7 @@ Partial Public Class fmain
         End If
     End Sub
 
-    Private Sub HandleTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainTabControl.SelectedIndexChanged
         ' Modes are matched by tab caption text. A tab whose caption matches none of these leaves
         ' the current mode unchanged.
         If MainTabControl.SelectedTab.Text = StringResolver.DecodeString(1445692312) Then
@@ -361,19 +361,19 @@ Partial Public Class fmain
 
     Private Sub OpenBlockEditor(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BlockEditorMenuItem.Click
         My.Forms.BlockEditorForm.Visible = True
-        EngineContext.SharedState.Rebuild()
-        EngineContext.SharedState.Rebuild(0, 0, 0, 0)
+        EngineContext.SharedState.ReloadHeights()
+        EngineContext.SharedState.RenderWithSelection(0, 0, 0, 0)
     End Sub
 
-    Private Sub FlagGeneralObjectSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FlagGeneralObjectSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendButton.Click
         ' AndAlso order matters. The -1 check must come first so BlockData is never indexed with
         ' -1, and destroyed entries are skipped before their class and type are read.
-        If ObjectManager.Selection.ObjectIndex <> -1 AndAlso Not GameWorld.BlockData(ObjectManager.Selection.ObjectIndex).bDestroyFlag AndAlso (GameWorld.BlockData(ObjectManager.Selection.ObjectIndex).lObjClass = ObjectManager.E_ObjectClass.OT_General And GameWorld.BlockData(ObjectManager.Selection.ObjectIndex).lObjType = 6) Then
+        If ObjectManager.Selection.ObjectIndex <> -1 AndAlso Not GameWorld.Objects(ObjectManager.Selection.ObjectIndex).IsFree AndAlso (GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ObjectClass = ObjectManager.E_ObjectClass.OT_General And GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ModelType = 6) Then
             InputHandler.IsSelectingMesh = True
         End If
     End Sub
 
-    Private Sub ConfirmDeleteObject(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfirmDeleteObject(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
         ' The user confirms before the selection is checked. Answering Yes with nothing selected
         ' does nothing.
         If MsgBox(StringResolver.DecodeString(1445696283), vbYesNo, StringResolver.DecodeString(1445696306)) = vbYes Then
@@ -383,5 +383,31 @@ Partial Public Class fmain
                 ObjectManager.RemoveOccupant(CInt(MessageListBox.SelectedItem.ToString))
             End If
         End If
+    End Sub
+
+    Public Function GetPictureBox1() As PictureBox
+        Return PictureBox1
+    End Function
+
+    Public Function GetPictureBox3() As PictureBox
+        Return PictureBox3
+    End Function
+
+    Private Sub TrackViewMouse(ByVal sender As Object, ByVal e As MouseEventArgs) Handles LogoPictureBox.MouseMove
+        InputHandler.MouseX = e.X
+        InputHandler.MouseY = e.Y
+    End Sub
+
+    ''' <summary>
+    ''' A press that places, picks or selects an object does not sculpt.
+    ''' </summary>
+    Private Sub PressViewMouse(ByVal sender As Object, ByVal e As MouseEventArgs) Handles LogoPictureBox.MouseDown
+        InputHandler.MouseX = e.X
+        InputHandler.MouseY = e.Y
+        If Not InputHandler.Click(e.Button) Then InputHandler.ButtonsHeld = e.Button
+    End Sub
+
+    Private Sub ReleaseViewMouse(ByVal sender As Object, ByVal e As MouseEventArgs) Handles LogoPictureBox.MouseUp
+        InputHandler.ButtonsHeld = MouseButtons.None
     End Sub
 End Class
