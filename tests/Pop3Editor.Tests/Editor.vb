@@ -1,0 +1,61 @@
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the editor as the program does: the main form, made through My.Forms, shown on a UI
+''' thread of its own whose message loop keeps the frame loop and timers going. Tests run their
+''' steps on that thread through Ui.
+''' </summary>
+Public Module Editor
+    Private started As New ManualResetEvent(False)
+    Private uiThread As Thread
+    Private main As fmain
+
+    Public ReadOnly Property Form As fmain
+        Get
+            Start()
+            Return main
+        End Get
+    End Property
+
+    Private Sub Start()
+        If uiThread IsNot Nothing Then
+            started.WaitOne()
+            Return
+        End If
+        Environment.SetEnvironmentVariable("MONO_IOMAP", "all")
+        uiThread = New Thread(Sub()
+                                  ' My.Forms keeps one default instance per thread: this is the UI thread's.
+                                  main = My.Forms.fmain
+                                  AddHandler main.Shown, Sub() started.Set()
+                                  Application.Run(main)
+                              End Sub)
+        uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.IsBackground = True
+        uiThread.Start()
+        started.WaitOne()
+    End Sub
+
+    ''' <summary>Runs the step on the UI thread and waits for it.</summary>
+    Public Sub Ui(ByVal action As Action)
+        Form.Invoke(action)
+    End Sub
+
+    Public Function Ui(Of T)(ByVal func As Func(Of T)) As T
+        Return DirectCast(Form.Invoke(func), T)
+    End Function
+
+    ''' <summary>Lets the UI thread run its frame loop and timers for a while.</summary>
+    Public Sub Wait(ByVal milliseconds As Integer)
+        Thread.Sleep(milliseconds)
+        Ui(Sub() Application.DoEvents())
+    End Sub
+
+    ''' <summary>Raises a mouse event on a control as Windows Forms does for real input.</summary>
+    Public Sub Mouse(ByVal control As Control, ByVal eventName As String, ByVal button As MouseButtons, ByVal x As Integer, ByVal y As Integer)
+        Dim raise As MethodInfo = GetType(Control).GetMethod("On" & eventName, BindingFlags.Instance Or BindingFlags.NonPublic)
+        Ui(Sub() raise.Invoke(control, New Object() {New MouseEventArgs(button, 1, x, y, 0)}))
+    End Sub
+End Module
