@@ -68,6 +68,7 @@ Public NotInheritable Class HeightmapView
         Dim sf As System.Drawing.Bitmap = New System.Drawing.Bitmap((ox - x) + 1, (oy - y) + 1)
         selWidth = ox - x
         selHeight = oy - y
+        TileSetFlip = 0
         Dim f As Integer
         Dim px As Integer 'pixel left right coordinates
         Dim py As Integer 'pixel up down coordinates

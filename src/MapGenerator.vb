@@ -51,7 +51,7 @@ Public NotInheritable Class MapGenerator
     ''' </summary>
     Public Function RandomRange(ByVal low As Integer, ByVal high As Integer) As Integer
         Dim value As Integer
-        value = CInt(Int((high - low + 1) * Rnd() + low))
+        value = CInt(Int((high - low + 1) * CDbl(Rnd()) + low))
         Return value
     End Function
 
