@@ -125,8 +125,8 @@ Module GameWorld
                     writer.Write(HeightMap(x, z))
                 Next
             Next
-            For Each slot As Integer In ordinal.Keys
-                writer.Write(ToRecord(Objects(slot), ordinal))
+            For k As Integer = 0 To ObjectManager.LastObjectIndex
+                If Not Objects(k).IsFree Then writer.Write(ToRecord(Objects(k), ordinal))
             Next
         End Using
     End Sub
@@ -137,22 +137,23 @@ Module GameWorld
     ''' </summary>
     Public Sub LoadBedFile(ByVal path As String)
         Try
-            Dim data() As Byte = IO.File.ReadAllBytes(path)
-            Dim gridSize As Integer = 128 * 128 * 2
-            If data.Length < gridSize Or (data.Length - gridSize) Mod RecordSize <> 0 Then
-                Throw New IO.InvalidDataException(path & " is not a level file.")
-            End If
-            For x As Integer = 0 To 127
-                For z As Integer = 0 To 127
-                    HeightMap(x, z) = BitConverter.ToInt16(data, (x * 128 + z) * 2)
+            Using reader As New IO.BinaryReader(IO.File.OpenRead(path))
+                Dim gridSize As Integer = 128 * 128 * 2
+                If reader.BaseStream.Length < gridSize Or (reader.BaseStream.Length - gridSize) Mod RecordSize <> 0 Then
+                    Throw New IO.InvalidDataException(path & " is not a level file.")
+                End If
+                For x As Integer = 0 To 127
+                    For z As Integer = 0 To 127
+                        HeightMap(x, z) = reader.ReadInt16()
+                    Next
                 Next
-            Next
-            UpdateHeightmap(0, 0, -1, -1)
-            RefreshLandscape(0, 0, -1, -1)
-            ObjectManager.ClearAllObjects()
-            For offset As Integer = gridSize To data.Length - RecordSize Step RecordSize
-                FromRecord(data, offset)
-            Next
+                UpdateHeightmap(0, 0, -1, -1)
+                RefreshLandscape(0, 0, -1, -1)
+                ObjectManager.ClearAllObjects()
+                Do While reader.BaseStream.Position < reader.BaseStream.Length
+                    FromRecord(reader.ReadBytes(RecordSize))
+                Loop
+            End Using
         Catch ex As Exception
             TextureLoader.ShowError("Open level", ex)
         End Try
@@ -215,33 +216,33 @@ Module GameWorld
         Return bytes
     End Function
 
-    Private Sub FromRecord(ByVal data() As Byte, ByVal offset As Integer)
+    Private Sub FromRecord(ByVal data() As Byte)
         Dim record As New ObjectRecord
-        record.ModelType = data(offset)
-        record.ObjectClass = CType(data(offset + 1), ObjectManager.E_ObjectClass)
-        If data(offset + 2) <> 255 Then record.Owner = data(offset + 2)
-        record.Angle = BitConverter.ToInt16(data, offset + 33)
+        record.ModelType = data(0)
+        record.ObjectClass = CType(data(1), ObjectManager.E_ObjectClass)
+        If data(2) <> 255 Then record.Owner = data(2)
+        record.Angle = BitConverter.ToInt16(data, 33)
         ReDim record.Occupants(9)
         If record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = 2 Then
-            record.SpellParamA = BitConverter.ToInt32(data, offset + 7)
-            record.SpellParamB = BitConverter.ToInt32(data, offset + 11)
-            record.SpellParamC = BitConverter.ToInt32(data, offset + 15)
-            record.SpellParamD = BitConverter.ToInt32(data, offset + 19)
-            record.SpellParamE = BitConverter.ToInt32(data, offset + 23)
+            record.SpellParamA = BitConverter.ToInt32(data, 7)
+            record.SpellParamB = BitConverter.ToInt32(data, 11)
+            record.SpellParamC = BitConverter.ToInt32(data, 15)
+            record.SpellParamD = BitConverter.ToInt32(data, 19)
+            record.SpellParamE = BitConverter.ToInt32(data, 23)
         ElseIf record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = 6 Then
-            record.GeneralKind = data(offset + 7)
-            record.GeneralParamA = data(offset + 8)
-            record.GeneralParamB = data(offset + 9)
-            record.GeneralParamC = BitConverter.ToUInt16(data, offset + 10)
-            record.GeneralParamD = BitConverter.ToUInt16(data, offset + 12)
-            record.GeneralParamE = BitConverter.ToInt32(data, offset + 14)
-            record.GeneralFlagA = data(offset + 18) <> 0
-            record.GeneralFlagB = data(offset + 19) <> 0
+            record.GeneralKind = data(7)
+            record.GeneralParamA = data(8)
+            record.GeneralParamB = data(9)
+            record.GeneralParamC = BitConverter.ToUInt16(data, 10)
+            record.GeneralParamD = BitConverter.ToUInt16(data, 12)
+            record.GeneralParamE = BitConverter.ToInt32(data, 14)
+            record.GeneralFlagA = data(18) <> 0
+            record.GeneralFlagB = data(19) <> 0
             For k As Integer = 0 To 9
-                record.Occupants(k) = BitConverter.ToInt16(data, offset + 35 + k * 2)
+                record.Occupants(k) = BitConverter.ToInt16(data, 35 + k * 2)
             Next
         End If
-        ObjectManager.SpawnObject(record, BitConverter.ToInt16(data, offset + 3), BitConverter.ToInt16(data, offset + 5))
+        ObjectManager.SpawnObject(record, BitConverter.ToInt16(data, 3), BitConverter.ToInt16(data, 5))
     End Sub
 
 End Module
