@@ -795,6 +795,7 @@ NextCell:
     End Sub
 
     Private Sub AddObjectRecord(ByVal cellX As Integer, ByVal cellY As Integer, ByVal objectType As Byte, ByVal model As Byte, ByVal subType As Byte, ByVal angle As Integer)
+        ObjectManager.InitObjectSlot(objectType, model, cellX * 2, cellY * 2, angle)
     End Sub
 
     ''' <summary>

@@ -683,7 +683,7 @@ Partial Friend Module ObjectManager
         Dim added As Boolean = False
 
         For k As Integer = 0 To 9
-            If GameWorld.Objects(Selection.ObjectIndex).Occupants(k) = index - 1 Then
+            If GameWorld.Objects(Selection.ObjectIndex).Occupants(k) = index Then
                 MsgBox(StringResolver.DecodeString(1445701288), MsgBoxStyle.OkOnly)
                 Exit Sub
             End If
