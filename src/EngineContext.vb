@@ -60,9 +60,6 @@ Module EngineContext
         InputEngine = New TVInputEngine()
         GameWorld.Land = Scene.CreateLandscape()
         GameWorld.UpdateHeightmap(0, 0, -1, -1)
-        ReDim GameWorld.Objects(0)
-        GameWorld.Objects(0).IsFree = True
-        ObjectManager.LastObjectIndex = 0
 
         MaterialFactory.CreateMaterial("_dark_red_pointer")
         TextureLoader.LoadTextures()
