@@ -65,6 +65,7 @@ Module EngineContext
         TextureLoader.LoadTextures()
         ' The meshes come first: loading them sets the tribe labels the follower textures use.
         ObjectManager.LoadObjectMeshes()
+        ObjectManager.ClearSelection()
         FollowerSprites.LoadFollowerTextures()
         ' Nothing loads the building meshes PlaceBuilding clones, so each gets a blank placeholder.
         For Each building As String In New String() {"buildings", "temple", "spy_hut", "firewarrior_hut", "warrior_hut", "tower", "boathut", "balloonhut"}

@@ -9,7 +9,14 @@ Module ListItemHelper
     ''' </summary>
     Public Function GetSelectedId(ByVal list As Object) As Integer
         If list.SelectedIndex = -1 Then Return -1
-        Dim number As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(list.SelectedItem.ToString(), "\d+")
+        Return GetId(list.SelectedItem.ToString())
+    End Function
+
+    ''' <summary>
+    ''' The first number in the row; -1 when it holds none.
+    ''' </summary>
+    Public Function GetId(ByVal row As String) As Integer
+        Dim number As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(row, "\d+")
         If Not number.Success Then Return -1
         Return CInt(number.Value)
     End Function

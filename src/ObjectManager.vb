@@ -467,8 +467,9 @@ Partial Friend Module ObjectManager
             ' jump from 8 to 10. UpdateTypeSel is given the class before cmbType's index is set.
             My.Forms.fmain.PortComboBox.SelectedIndex = GameWorld.Objects(index).ObjectClass
             My.Forms.fmain.UpdateTypeSel(GameWorld.Objects(index).ObjectClass)
-            ' Model types start at 1 and the combo starts at 0.
-            My.Forms.fmain.ServerComboBox.SelectedIndex = GameWorld.Objects(index).ModelType - 1
+            ' Model types start at 1 and the combo starts at 0; its rows follow the type values in
+            ' order, and the building types jump from 8 to 13.
+            My.Forms.fmain.ServerComboBox.SelectedIndex = If(GameWorld.Objects(index).ObjectClass = E_ObjectClass.OT_Buildings, GetEnumEntries(Of E_BuildingTypes)().IndexOfKey(GameWorld.Objects(index).ModelType), GameWorld.Objects(index).ModelType - 1)
             My.Forms.fmain.EncryptionComboBox.SelectedIndex = GameWorld.Objects(index).Owner
 
             ' 6 is E_GeneralTypes.Trigger, the type AddGeneralObject gives. Only these objects
@@ -548,10 +549,9 @@ Partial Friend Module ObjectManager
         ' removed for them.
         For r As Integer = 0 To My.Forms.fmain.ListBox1.Items.Count - 1
             entry = My.Forms.fmain.ListBox1.Items(r).ToString()
-            ' The text between the first marker and the closing marker must be the slot number
-            ' exactly as CreateObject writes it into lstObjects. CInt throws on any other text, so
-            ' the add format and this parse have to change together.
-            entryIndex = CInt(entry.Substring(entry.IndexOf(StringResolver.DecodeString(1445692372)) + 1, entry.IndexOf(StringResolver.DecodeString(1445692364)) - entry.IndexOf(StringResolver.DecodeString(1445692372)) - 1))
+            ' The first number in the row is its slot, as the list's selection reads it, in the
+            ' rows of CreateObject, PlaceBuilding and CreateFollower alike.
+            entryIndex = ListItemHelper.GetId(entry)
             If entryIndex = index Then
                 My.Forms.fmain.ListBox1.Items.RemoveAt(r)
                 Exit For

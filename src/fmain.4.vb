@@ -46,9 +46,8 @@ Partial Public Class fmain
 
     Private Sub OpenMapFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenMenuItem.Click
         OpenDialog.Filter = StringResolver.DecodeString(1445696657)
-        OpenDialog.ShowDialog()
 
-        If OpenDialog.FileName <> String.Empty Then
+        If OpenDialog.ShowDialog() = DialogResult.OK Then
             Dim filepath As String = OpenDialog.FileName
             ' Derives a second path by replacing every match in the file path, case-sensitive,
             ' starting at the first character. The load below always uses the chosen file. The
@@ -122,9 +121,7 @@ Partial Public Class fmain
 
     Private Sub BrowseLoadFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click, ExitMenuItem.Click
 
-        SaveDialog.ShowDialog()
-
-        If SaveDialog.FileName <> String.Empty Then
+        If SaveDialog.ShowDialog() = DialogResult.OK Then
             Call GameWorld.SaveMapData(SaveDialog.FileName)
         End If
 
@@ -132,12 +129,14 @@ Partial Public Class fmain
     End Sub
 
     Private Sub ResetTerrain(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsMenuItem.Click
+        ObjectManager.ClearAllObjects()
         GameWorld.Objects = Nothing
         ' Leaves exactly one slot, index 0, so BlockData is never empty. Marking it destroyed
         ' makes bDestroyFlag checks, such as FlagGeneralObjectSelected, skip it.
         ReDim GameWorld.Objects(0)
         GameWorld.Objects(0).IsFree = True
         ObjectManager.LastObjectIndex = 0
+        ObjectManager.ClearSelection()
 
         Dim X, Y As Integer
         ' Sets the height difference of every cell in the 128 x 128 grid to 0.
@@ -258,11 +257,10 @@ Partial Public Class fmain
 
     Private Sub LoadScriptFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         OpenDialog.Filter = StringResolver.DecodeString(1445696339)
-        OpenDialog.ShowDialog()
 
-        ' An empty file name or a missing file returns early and keeps the previously loaded
+        ' A cancelled dialog or a missing file returns early and keeps the previously loaded
         ' script.
-        If (OpenDialog.FileName = String.Empty) Then
+        If OpenDialog.ShowDialog() <> DialogResult.OK Then
             Return
         End If
 
@@ -335,7 +333,8 @@ Partial Public Class fmain
     Private Sub SelectObjectIndex(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
         Dim index As Integer = CInt(ListItemHelper.GetSelectedId(ListBox1))
         ObjectManager.Selection.ObjectIndex = index
-        ObjectManager.SelectObject(index)
+        ' -1 when the selected row is removed, as Delete does: nothing is selected then.
+        If index <> -1 Then ObjectManager.SelectObject(index)
     End Sub
 
     Private Sub DeleteSelectedObject(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteItemButton.Click

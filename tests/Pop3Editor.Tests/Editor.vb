@@ -12,6 +12,8 @@ Public Module Editor
     Private started As New ManualResetEvent(False)
     Private uiThread As Thread
     Private main As fmain
+    ''' <summary>The selected slot when the editor is first shown, before any test acts.</summary>
+    Public SelectionAtStart As Integer
 
     Public ReadOnly Property Form As fmain
         Get
@@ -29,7 +31,10 @@ Public Module Editor
         uiThread = New Thread(Sub()
                                   ' My.Forms keeps one default instance per thread: this is the UI thread's.
                                   main = My.Forms.fmain
-                                  AddHandler main.Shown, Sub() started.Set()
+                                  AddHandler main.Shown, Sub()
+                                                             SelectionAtStart = ObjectManager.Selection.ObjectIndex
+                                                             started.Set()
+                                                         End Sub
                                   Application.Run(main)
                               End Sub)
         uiThread.SetApartmentState(ApartmentState.STA)
@@ -57,5 +62,21 @@ Public Module Editor
     Public Sub Mouse(ByVal control As Control, ByVal eventName As String, ByVal button As MouseButtons, ByVal x As Integer, ByVal y As Integer)
         Dim raise As MethodInfo = GetType(Control).GetMethod("On" & eventName, BindingFlags.Instance Or BindingFlags.NonPublic)
         Ui(Sub() raise.Invoke(control, New Object() {New MouseEventArgs(button, 1, x, y, 0)}))
+    End Sub
+
+    ''' <summary>Runs a step that may show message boxes and closes them, so none is left waiting.</summary>
+    Public Sub Answered(ByVal action As Action)
+        Dim result As IAsyncResult = Form.BeginInvoke(action)
+        For tries As Integer = 1 To 100
+            If result.IsCompleted Then Exit For
+            Thread.Sleep(100)
+            Ui(Sub()
+                   For Each open As System.Windows.Forms.Form In Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
+                       If open.Modal Then open.Close()
+                   Next
+               End Sub)
+        Next
+        Assert.True(result.IsCompleted)
+        Form.EndInvoke(result)
     End Sub
 End Module

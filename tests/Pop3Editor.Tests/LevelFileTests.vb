@@ -82,21 +82,45 @@ Public Class LevelFileTests
     End Sub
 
     <Fact>
-    Public Sub NewFlattensTheLandAndEmptiesTheObjectTable()
+    Public Sub NewFlattensTheLandAndEmptiesTheObjectTableListAndSelection()
         Dim form As fmain = Editor.Form
         Ui(Sub()
                GameWorld.HeightDifference(5, 6, 50)
-               Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Followers, .ModelType = E_FollowerTypes.Shaman, .Owner = 1}, 12, 13)
+               Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Scenery, .ModelType = 1}, 2, 2)
+               Dim shaman As Integer = Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Followers, .ModelType = E_FollowerTypes.Shaman, .Owner = 1}, 12, 13)
+               Dim mesh As MTV3D65.TVMesh = GameWorld.Objects(shaman).Mesh
+               ' The object list and its Delete button, on the General tab.
+               form.MainTabControl.SelectedTab = form.SecondTabPage
+               form.DetailTabControl.SelectedTab = form.HeaderTabPage
+               form.ListBox1.SelectedIndex = 1
                form.OptionsMenuItem.PerformClick()
+               Assert.Empty(form.ListBox1.Items)
+               Assert.Equal(-1, ObjectManager.Selection.ObjectIndex)
+               Assert.False(mesh.IsEnabled())
+               form.DeleteItemButton.PerformClick()
                Assert.Equal(0, ObjectManager.LastObjectIndex)
                Assert.Single(GameWorld.Objects)
                Assert.True(GameWorld.Objects(0).IsFree)
                Assert.True(Enumerable.Range(0, 128 * 128).All(Function(i) GameWorld.HeightMap(i \ 128, i Mod 128) = 0))
                Assert.Equal(GameWorld.BaseHeights(5, 6) - 0.6F, GameWorld.Land.GetHeight(5 * 32, 6 * 32), 3)
-               ' The next object takes slot 0.
+               ' The next object takes slot 0 and its row selects and deletes it.
                Assert.Equal(0, Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Scenery, .ModelType = 2}, 1, 1))
+               form.ListBox1.SelectedIndex = 0
+               form.DeleteItemButton.PerformClick()
+               Assert.True(GameWorld.Objects(0).IsFree)
                form.OptionsMenuItem.PerformClick()
            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancelInTheSaveDialogWritesNothing()
+        Dim form As fmain = Editor.Form
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "pop3editor-cancelled.dat")
+        IO.File.Delete(path)
+        ' As after a Save to that file.
+        Ui(Sub() form.SaveDialog.FileName = path)
+        Answered(Sub() form.SaveMenuItem.PerformClick())
+        Assert.False(IO.File.Exists(path))
     End Sub
 
     <Fact>

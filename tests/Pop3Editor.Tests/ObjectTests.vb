@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports System.Threading
 
 ''' <summary>
 ''' Objects: class and type, spawn, select, delete, trigger occupants and the random map generator,
@@ -63,22 +62,6 @@ Public Class ObjectTests
         Assert.InRange(position.z, point.Y - within, point.Y + within)
     End Sub
 
-    ''' <summary>Runs a step that may show message boxes and closes them, so none is left waiting.</summary>
-    Private Sub Answered(ByVal action As Action)
-        Dim result As IAsyncResult = Editor.Form.BeginInvoke(action)
-        For tries As Integer = 1 To 100
-            If result.IsCompleted Then Exit For
-            Thread.Sleep(100)
-            Ui(Sub()
-                   For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                       If open.Modal Then open.Close()
-                   Next
-               End Sub)
-        Next
-        Assert.True(result.IsCompleted)
-        Editor.Form.EndInvoke(result)
-    End Sub
-
     <Fact>
     Public Sub ClassAndTypeCombosFillTheTypeListAndSetThePendingClassAndType()
         Dim form As fmain = Fresh()
@@ -101,6 +84,7 @@ Public Class ObjectTests
         Spawn(2, 0, 2, 300, 100)
         Spawn(5, 8, 3, 100, 300)
         Spawn(6, 5, 0, 300, 300)
+        Spawn(6, 0, 0, 200, 200)
         Ui(Sub()
                Dim expected(,) As Integer = {{1, 2, 1}, {2, 1, 2}, {5, 9, 3}, {6, 6, 0}}
                For slot As Integer = 0 To 3
@@ -113,6 +97,9 @@ Public Class ObjectTests
                Assert.Equal(CInt(Int(LandAt(300, 100).X / 32)), Obj(1).TileX)
                AssertUnder(2, LandAt(100, 300), 8)
                AssertUnder(3, LandAt(300, 300), 8)
+               ' A Light has no mesh to place; its record lies under the click.
+               Assert.InRange(Obj(4).PosX, LandAt(200, 200).X - 8, LandAt(200, 200).X + 8)
+               Assert.InRange(Obj(4).PosZ, LandAt(200, 200).Y - 8, LandAt(200, 200).Y + 8)
                ' Followers, buildings and scenery write a row; a trigger does not.
                Assert.Equal(3, form.ListBox1.Items.Count)
                Assert.StartsWith("(0)", form.ListBox1.Items(0).ToString())
@@ -154,21 +141,37 @@ Public Class ObjectTests
     End Sub
 
     <Fact>
-    Public Sub DeleteReleasesTheSelectedObjectAndTheNextSpawnReusesItsSlot()
+    Public Sub DeleteReleasesTheSelectedObjectAndItsRowAndTheNextSpawnReusesItsSlot()
         Dim form As fmain = Fresh()
-        Spawn(6, 5, 0, 300, 300)
-        Spawn(6, 5, 0, 100, 100)
+        Spawn(5, 0, 0, 100, 300)
+        Spawn(2, 0, 1, 300, 100)
+        Spawn(1, 1, 1, 100, 100)
         Ui(Sub()
-               ObjectManager.Selection.ObjectIndex = 0
-               form.DeleteItemButton.PerformClick()
-               Assert.True(Obj(0).IsFree)
-               Assert.Null(Obj(0).Mesh)
-               Assert.False(Obj(1).IsFree)
-           End Sub)
-        Spawn(6, 5, 0, 200, 200)
-        Ui(Sub()
+               ' The building's row, then the follower's, each while other rows are listed.
+               For Each slot As Integer In {1, 2}
+                   form.ListBox1.SelectedIndex = 1
+                   form.DeleteItemButton.PerformClick()
+                   Assert.True(Obj(slot).IsFree)
+                   Assert.Null(Obj(slot).Mesh)
+               Next
                Assert.False(Obj(0).IsFree)
-               Assert.Equal(1, ObjectManager.LastObjectIndex)
+               Assert.StartsWith("0", form.ListBox1.Items.Cast(Of Object).Single().ToString())
+           End Sub)
+        Spawn(5, 0, 0, 200, 200)
+        Ui(Sub() Assert.False(Obj(1).IsFree))
+    End Sub
+
+    <Fact>
+    Public Sub SelectingABuildingShowsItsOwnTypeRowBeyondTheGapInTheTypeValues()
+        Dim form As fmain = Fresh()
+        Spawn(2, 8, 0, 100, 100)
+        Spawn(2, 12, 0, 300, 300)
+        Ui(Sub()
+               form.ListBox1.SelectedIndex = 0
+               Assert.Equal(8, form.ServerComboBox.SelectedIndex)
+               Assert.Equal(CInt(ObjectManager.E_BuildingTypes.BoatHut), ObjectManager.PendingCountB)
+               form.ListBox1.SelectedIndex = 1
+               Assert.Equal(12, form.ServerComboBox.SelectedIndex)
            End Sub)
     End Sub
 

@@ -9,6 +9,8 @@ Public Class StartTests
                Assert.Equal(4096.0F, GameWorld.Land.GetLandRealWidth())
                Assert.True(EngineContext.IsRunning)
                Assert.True(GameWorld.Objects(0).IsFree)
+               ' Nothing is selected at start, so Delete releases nothing.
+               Assert.Equal(-1, Editor.SelectionAtStart)
                ' With the mouse over the middle of the view, the Medium Cross brush shows 12 of its 25 spheres.
                InputHandler.MouseX = form.LogoPictureBox.Width \ 2
                InputHandler.MouseY = form.LogoPictureBox.Height \ 2
