@@ -67,15 +67,27 @@ Public Class BlockEditorForm
     End Sub
 
     Private Sub FlipBlockRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlipRowsButton.Click
-        EngineContext.SharedState.FlipRows()
+        Try
+            EngineContext.SharedState.FlipRows()
+        Catch ex As Exception
+            TextureLoader.ShowError("Flip rows", ex)
+        End Try
     End Sub
 
     Private Sub FlipBlockColumns(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlipColumnsButton.Click
-        EngineContext.SharedState.FlipColumns()
+        Try
+            EngineContext.SharedState.FlipColumns()
+        Catch ex As Exception
+            TextureLoader.ShowError("Flip columns", ex)
+        End Try
     End Sub
 
     Private Sub RotateBlock(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateButton.Click
-        EngineContext.SharedState.Rotate()
+        Try
+            EngineContext.SharedState.Rotate()
+        Catch ex As Exception
+            TextureLoader.ShowError("Rotate block", ex)
+        End Try
     End Sub
 
     ''' <summary>

@@ -104,10 +104,11 @@ Public NotInheritable Class HeightmapView
     End Sub
 
     ''' <summary>
-    ''' Mirrors the block top to bottom: output row py takes row selHeight - py. Expects Mit to be
-    ''' (selWidth+1) by (selHeight+1), as CopySelection leaves it.
+    ''' Mirrors the block top to bottom as it stands: output row py takes row selHeight - py, where
+    ''' selWidth and selHeight are Mit's own upper bounds, so a rotated block flips too.
     ''' </summary>
     Sub FlipColumns()
+        Dim selWidth As Integer = Mit.GetUpperBound(0), selHeight As Integer = Mit.GetUpperBound(1)
         Dim result(selWidth, selHeight) As Integer
         Dim sf As System.Drawing.Bitmap = New System.Drawing.Bitmap(selWidth + 1, selHeight + 1)
         Dim f As Integer
@@ -136,9 +137,11 @@ Public NotInheritable Class HeightmapView
 
 
     ''' <summary>
-    ''' Mirrors the block left to right: output column px takes column selWidth - px.
+    ''' Mirrors the block left to right as it stands: output column px takes column selWidth - px,
+    ''' where selWidth and selHeight are Mit's own upper bounds, as in FlipColumns.
     ''' </summary>
     Sub FlipRows()
+        Dim selWidth As Integer = Mit.GetUpperBound(0), selHeight As Integer = Mit.GetUpperBound(1)
 
         Dim result(selWidth, selHeight) As Integer
         Dim sf As System.Drawing.Bitmap = New System.Drawing.Bitmap(selWidth + 1, selHeight + 1)

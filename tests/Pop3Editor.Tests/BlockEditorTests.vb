@@ -44,6 +44,27 @@ Public Class BlockEditorTests
     End Sub
 
     <Fact>
+    Public Sub FlipsAfterARotateFlipTheRotatedBlock()
+        Dim blocks As BlockEditorForm = Open()
+        Drag(blocks, 10, 20, 12, 21)
+        Ui(Sub()
+               blocks.RotateButton.PerformClick()
+               blocks.FlipRowsButton.PerformClick()
+               blocks.FlipColumnsButton.PerformClick()
+               Assert.Equal(New Size(2, 3), blocks.SelectionPicture.Image.Size)
+           End Sub)
+        Mouse(blocks.MapPicture, "MouseDown", MouseButtons.Right, 30 * 3 + 1, 60 * 3 + 1)
+        ' The rotated block's cell (a, b) is the copied cell (10 + b, 20 + a); both flips turn it end to end.
+        Ui(Sub()
+               For a As Integer = 0 To 1
+                   For b As Integer = 0 To 2
+                       Assert.Equal(100 * (12 - b) + 21 - a, GameWorld.HeightMap(30 + a, 60 + b))
+                   Next
+               Next
+           End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ClearZeroesTheOutlinedCellsOnly()
         Dim blocks As BlockEditorForm = Open()
         Drag(blocks, 10, 20, 11, 21)
@@ -98,6 +119,21 @@ Public Class BlockEditorTests
                Assert.True(My.Forms.frmError.Visible)
                Assert.StartsWith("Paste block", My.Forms.frmError.ErrorDetails.Text)
                My.Forms.frmError.Visible = False
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AFlipOrRotateBeforeACopyIsReported()
+        ' The one HeightmapView made at start keeps the last copy while the editor runs; a new one
+        ' is what the program has on a fresh start, before any copy.
+        Ui(Sub() EngineContext.SharedState = New HeightmapView())
+        Dim blocks As BlockEditorForm = Open()
+        Ui(Sub()
+               For Each button As Button In {blocks.FlipRowsButton, blocks.FlipColumnsButton, blocks.RotateButton}
+                   button.PerformClick()
+                   Assert.True(My.Forms.frmError.Visible And blocks.Visible)
+                   My.Forms.frmError.Visible = False
+               Next
            End Sub)
     End Sub
 
