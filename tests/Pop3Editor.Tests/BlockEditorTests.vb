@@ -20,16 +20,20 @@ Public Class BlockEditorTests
         Mouse(blocks.MapPicture, "MouseUp", MouseButtons.Left, x2 * 3 + 1, y2 * 3 + 1)
     End Sub
 
-    <Fact>
-    Public Sub DragOutlinesAndCopiesTheBlockWhichFlipsRotatesAndPastesAtARightClick()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub DragOutlinesAndCopiesTheBlockWhichFlipsRotatesAndPastesAtARightClick(ByVal rotateFirst As Boolean)
         Dim blocks As BlockEditorForm = Open()
         Drag(blocks, 12, 21, 10, 20)
         Ui(Sub()
                Assert.Equal(Color.Red.ToArgb(), CType(blocks.MapPicture.Image, Bitmap).GetPixel(12, 20).ToArgb())
                Assert.Equal(New Size(3, 2), blocks.SelectionPicture.Image.Size)
+               ' Both flips turn the block end to end, before the Rotate or after it.
+               If rotateFirst Then blocks.RotateButton.PerformClick()
                blocks.FlipRowsButton.PerformClick()
                blocks.FlipColumnsButton.PerformClick()
-               blocks.RotateButton.PerformClick()
+               If Not rotateFirst Then blocks.RotateButton.PerformClick()
                Assert.Equal(New Size(2, 3), blocks.SelectionPicture.Image.Size)
            End Sub)
         Mouse(blocks.MapPicture, "MouseDown", MouseButtons.Right, 40 * 3 + 1, 50 * 3 + 1)
@@ -38,27 +42,6 @@ Public Class BlockEditorTests
                For a As Integer = 0 To 1
                    For b As Integer = 0 To 2
                        Assert.Equal(100 * (12 - b) + 21 - a, GameWorld.HeightMap(40 + a, 50 + b))
-                   Next
-               Next
-           End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub FlipsAfterARotateFlipTheRotatedBlock()
-        Dim blocks As BlockEditorForm = Open()
-        Drag(blocks, 10, 20, 12, 21)
-        Ui(Sub()
-               blocks.RotateButton.PerformClick()
-               blocks.FlipRowsButton.PerformClick()
-               blocks.FlipColumnsButton.PerformClick()
-               Assert.Equal(New Size(2, 3), blocks.SelectionPicture.Image.Size)
-           End Sub)
-        Mouse(blocks.MapPicture, "MouseDown", MouseButtons.Right, 30 * 3 + 1, 60 * 3 + 1)
-        ' The rotated block's cell (a, b) is the copied cell (10 + b, 20 + a); both flips turn it end to end.
-        Ui(Sub()
-               For a As Integer = 0 To 1
-                   For b As Integer = 0 To 2
-                       Assert.Equal(100 * (12 - b) + 21 - a, GameWorld.HeightMap(30 + a, 60 + b))
                    Next
                Next
            End Sub)

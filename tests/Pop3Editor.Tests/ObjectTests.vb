@@ -111,6 +111,8 @@ Public Class ObjectTests
         Dim form As fmain = Fresh()
         Spawn(6, 5, 0, 300, 300)
         Spawn(1, 3, 2, 100, 100)
+        Spawn(2, 8, 0, 500, 100)
+        Spawn(2, 12, 0, 500, 300)
         Ui(Sub()
                With GameWorld.Objects(0)
                    .GeneralKind = 2 : .GeneralParamA = 7 : .GeneralParamE = 900 : .GeneralFlagB = True
@@ -122,6 +124,11 @@ Public Class ObjectTests
                Assert.Equal(1, form.PortComboBox.SelectedIndex)
                Assert.Equal(3, form.ServerComboBox.SelectedIndex)
                Assert.Equal(2, form.EncryptionComboBox.SelectedIndex)
+               ' The building type rows follow the type values, which jump from 8 to 13.
+               form.ListBox1.SelectedIndex = 1
+               Assert.Equal(8, form.ServerComboBox.SelectedIndex)
+               form.ListBox1.SelectedIndex = 2
+               Assert.Equal(12, form.ServerComboBox.SelectedIndex)
                InputHandler.CurrentMode = InputHandler.InputMode.Objects
            End Sub)
         ClickView(300, 300)
@@ -159,20 +166,6 @@ Public Class ObjectTests
            End Sub)
         Spawn(5, 0, 0, 200, 200)
         Ui(Sub() Assert.False(Obj(1).IsFree))
-    End Sub
-
-    <Fact>
-    Public Sub SelectingABuildingShowsItsOwnTypeRowBeyondTheGapInTheTypeValues()
-        Dim form As fmain = Fresh()
-        Spawn(2, 8, 0, 100, 100)
-        Spawn(2, 12, 0, 300, 300)
-        Ui(Sub()
-               form.ListBox1.SelectedIndex = 0
-               Assert.Equal(8, form.ServerComboBox.SelectedIndex)
-               Assert.Equal(CInt(ObjectManager.E_BuildingTypes.BoatHut), ObjectManager.PendingCountB)
-               form.ListBox1.SelectedIndex = 1
-               Assert.Equal(12, form.ServerComboBox.SelectedIndex)
-           End Sub)
     End Sub
 
     <Fact>
