@@ -97,16 +97,15 @@ Partial Public NotInheritable Class TerrainMapRenderer
             keptObjects = Nothing
             Select Case MapMode
                 Case ToolMode.MirrorX
-                    ' Columns 0 to 64 are buffered first because their targets, 127 down to 63,
-                    ' overlap the source at 63 and 64; copying in place would read overwritten
-                    ' values. Columns 63 and 64 end up swapped.
+                    ' Columns 0 to 63 are copied from a buffer onto 127 down to 64; the source half
+                    ' keeps its values.
                     heightBuffer = New Single(64, 127) {}
                     For column As Integer = 0 To 64
                         For row As Integer = 0 To 127
                             heightBuffer(column, row) = GameWorld.HeightMap(column, row)
                         Next
                     Next
-                    For column As Integer = 0 To 64
+                    For column As Integer = 0 To 63
                         For row As Integer = 0 To 127
                             ' Heights came from Short values, so converting back is exact.
                             GameWorld.HeightMap(127 - column, row) = CShort(heightBuffer(column, row))
@@ -135,14 +134,14 @@ Partial Public NotInheritable Class TerrainMapRenderer
                             ' marking -1 also keeps the follower branch from copying the same
                             ' object.
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Scenery Then
-                                ' Cell x is 256 minus position/16, e.g. x 1000 gives 62.5 and
-                                ' CInt(193.5) = 194, since CInt rounds halves to even.
-                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(256.0F - GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().x / 16.0F), CInt(GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().z / 16.0F), 0)
+                                ' The record holds cell * 16 + 8, so cell x goes to 255 minus it, e.g.
+                                ' PosX 3112 (cell 194) gives 61.
+                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(255.5F - GameWorld.Objects(keptObjects(index)).PosX / 16.0F), CInt(GameWorld.Objects(keptObjects(index)).PosZ / 16.0F - 0.5F), 0)
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
                                 ' Followers mirror PosX directly, without the /16 used for scenery
-                                ' model positions.
+                                ' positions.
                                 FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ModelType, ObjectManager.E_FollowerTypes), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosX), CInt(GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
                                 keptObjects(index) = -1
                             End If
@@ -156,7 +155,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                         Next
                     Next
                     For column As Integer = 0 To 127
-                        For row As Integer = 0 To 64
+                        For row As Integer = 0 To 63
                             GameWorld.HeightMap(column, 127 - row) = CShort(heightBuffer(column, row))
                         Next
                     Next
@@ -175,7 +174,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     For index As Integer = 0 To lastKept
                         If Not GameWorld.Objects(keptObjects(index)).IsFree Then
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Scenery Then
-                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().x / 16.0F), CInt(256.0F - GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().z / 16.0F), 0)
+                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(GameWorld.Objects(keptObjects(index)).PosX / 16.0F - 0.5F), CInt(255.5F - GameWorld.Objects(keptObjects(index)).PosZ / 16.0F), 0)
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
@@ -193,7 +192,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                             heightBuffer(column, row) = GameWorld.HeightMap(column, row)
                         Next
                     Next
-                    For column As Integer = 0 To 64
+                    For column As Integer = 0 To 63
                         For row As Integer = 0 To 127
                             GameWorld.HeightMap(127 - column, row) = CShort(heightBuffer(column, row))
                         Next
@@ -213,7 +212,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     For index As Integer = 0 To lastKept
                         If Not GameWorld.Objects(keptObjects(index)).IsFree Then
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Scenery Then
-                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(256.0F - GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().x / 16.0F), CInt(GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().z / 16.0F), 0)
+                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(255.5F - GameWorld.Objects(keptObjects(index)).PosX / 16.0F), CInt(GameWorld.Objects(keptObjects(index)).PosZ / 16.0F - 0.5F), 0)
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
@@ -232,7 +231,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                         Next
                     Next
                     For column As Integer = 0 To 127
-                        For row As Integer = 0 To 64
+                        For row As Integer = 0 To 63
                             GameWorld.HeightMap(column, 127 - row) = CShort(heightBuffer(column, row))
                         Next
                     Next
@@ -251,7 +250,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     For index As Integer = 0 To lastKept
                         If Not GameWorld.Objects(keptObjects(index)).IsFree Then
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Scenery Then
-                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().x / 16.0F), CInt(256.0F - GameWorld.Objects(keptObjects(index)).Mesh.GetPosition().z / 16.0F), 0)
+                                ObjectManager.CreateObject(GameWorld.Objects(keptObjects(index)).ObjectClass, GameWorld.Objects(keptObjects(index)).ModelType, CInt(GameWorld.Objects(keptObjects(index)).PosX / 16.0F - 0.5F), CInt(255.5F - GameWorld.Objects(keptObjects(index)).PosZ / 16.0F), 0)
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then

@@ -641,7 +641,7 @@ Public NotInheritable Class TerrainSculptor
         For index = 0 To 24
             posX = spheres(index).Mesh.GetPosition().x
             posZ = spheres(index).Mesh.GetPosition().z
-            If GameWorld.Land.GetHeight(posX, posZ) > peak Then
+            If spheres(index).Mesh.IsEnabled AndAlso GameWorld.Land.GetHeight(posX, posZ) > peak Then
                 peak = GameWorld.Land.GetHeight(posX, posZ)
             End If
         Next index
@@ -679,7 +679,7 @@ Public NotInheritable Class TerrainSculptor
                     cellZ = cellZ - 127
                 End If
 
-                GameWorld.HeightMap(cellX, cellZ) = CShort((newHeight - currentSpeed * EngineContext.Engine.AccurateTimeElapsed * 0.01F * spheres(sphereIndex).Weight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
+                GameWorld.HeightMap(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
                 If posX > maxX Then
                     maxX = CInt(posX)
                 End If

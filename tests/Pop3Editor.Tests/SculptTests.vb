@@ -153,6 +153,24 @@ Public Class SculptTests
     End Sub
 
     <Fact>
+    Public Sub SoftPointPressFloodsToThePeakUnderTheBrushOnly()
+        Dim form As fmain = Flat()
+        Click(form.RadioButton1, form.RadioButton4)
+        ' The spheres the Point brush leaves out stand at the raised corner.
+        Ui(Sub() GameWorld.HeightDifference(0, 0, 543))
+        Hold(form, MoveTo(form, 3200, 1920), MouseButtons.Left)
+        Assert.True(Raw(100, 60) < 10)
+    End Sub
+
+    <Fact>
+    Public Sub SoftPressStoresTheRawCellOfTheLandscapeHeight()
+        Dim form As fmain = Flat()
+        Click(form.RadioButton1, form.RadioButton4)
+        Hold(form, MoveTo(form, 3200, 1920), MouseButtons.Left)
+        Assert.Equal(CShort(Ground(100, 60) * 5 + 3), Raw(100, 60))
+    End Sub
+
+    <Fact>
     Public Sub BrushLayoutsFollowSizeAndShape()
         Dim form As fmain = Flat()
         MoveTo(form, 2048, 2048)
@@ -227,7 +245,7 @@ Public Class SculptTests
         Ui(Sub()
                form.MainTabControl.SelectedTab = form.TabPage1
                Dim preview As Func(Of Integer, Integer, Color) = Function(x, y) DirectCast(form.PictureBox3.Image, Bitmap).GetPixel(x, y)
-               ' Horizontal: columns 0 to 64 are copied onto 127 down to 63.
+               ' Horizontal: columns 0 to 63 are copied onto 127 down to 64.
                GameWorld.HeightMap(10, 20) = 600
                GameWorld.HeightMap(120, 30) = 400
                form.RadioButton23.PerformClick()
@@ -243,7 +261,7 @@ Public Class SculptTests
                Assert.Equal({True, False}, {preview(100, 64) = Red, preview(64, 100) = Red})
                form.Button7.PerformClick()
                Assert.Equal(600S, GameWorld.HeightMap(10, 107))
-               Assert.Contains(GameWorld.Objects.Take(ObjectManager.LastObjectIndex + 1), Function(o) Not o.IsFree AndAlso o.Mesh.GetPosition().z = 216 * 16 + 8)
+               Assert.Contains(GameWorld.Objects.Take(ObjectManager.LastObjectIndex + 1), Function(o) Not o.IsFree AndAlso o.Mesh.GetPosition().z = 215 * 16 + 8)
                ' Four-way: the top-left quadrant is copied into all four.
                ObjectManager.ClearAllObjects()
                GameWorld.HeightMap(10, 107) = 0
@@ -251,6 +269,50 @@ Public Class SculptTests
                Assert.Equal({True, False}, {preview(64, 30) = Red, preview(64, 100) = Red})
                form.Button7.PerformClick()
                Assert.Equal({600S, 600S, 600S}, {GameWorld.HeightMap(117, 20), GameWorld.HeightMap(10, 107), GameWorld.HeightMap(117, 107)})
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MirrorsKeepTheSourceHalfAndCopyItOntoTheOther()
+        Dim form As fmain = Flat()
+        Ui(Sub()
+               form.MainTabControl.SelectedTab = form.TabPage1
+               ' Column (row) 63 keeps its value and gives it to 64; a bump at 64 is gone.
+               GameWorld.HeightMap(63, 30) = 300
+               GameWorld.HeightMap(64, 40) = 500
+               form.RadioButton23.PerformClick()
+               form.Button7.PerformClick()
+               Assert.Equal({300S, 300S, 0S, 0S}, {GameWorld.HeightMap(63, 30), GameWorld.HeightMap(64, 30), GameWorld.HeightMap(63, 40), GameWorld.HeightMap(64, 40)})
+               GameWorld.HeightMap(30, 63) = 300
+               GameWorld.HeightMap(40, 64) = 500
+               form.RadioButton22.PerformClick()
+               form.Button7.PerformClick()
+               Assert.Equal({300S, 300S, 0S, 0S}, {GameWorld.HeightMap(30, 63), GameWorld.HeightMap(30, 64), GameWorld.HeightMap(40, 63), GameWorld.HeightMap(40, 64)})
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MirroredSceneryStandsAtTheMirroredCellOfItsOriginal()
+        Dim form As fmain = Flat()
+        Ui(Sub()
+               form.MainTabControl.SelectedTab = form.TabPage1
+               ' A mirror takes cell c to 255 - c on its axis and keeps the other cell.
+               Dim cells As Func(Of String) = Function() String.Join(" ", From o In GameWorld.Objects.Take(ObjectManager.LastObjectIndex + 1) Where Not o.IsFree Select CStr((o.PosX - 8) / 16) & "," & CStr((o.PosZ - 8) / 16))
+               ObjectManager.CreateObject(ObjectManager.E_ObjectClass.OT_Scenery, 1, 194, 41, 0)
+               form.RadioButton23.PerformClick()
+               form.Button7.PerformClick()
+               Assert.Equal("194,41 61,41", cells())
+               form.RadioButton22.PerformClick()
+               form.Button7.PerformClick()
+               Assert.Equal("194,41 61,41 194,214 61,214", cells())
+               ObjectManager.ClearAllObjects()
+               ObjectManager.CreateObject(ObjectManager.E_ObjectClass.OT_Scenery, 1, 194, 41, 0)
+               form.RadioButton21.PerformClick()
+               form.Button7.PerformClick()
+               Assert.Equal("194,41 61,41 194,214 61,214", cells())
+               ' File > New leaves the object table at one free slot, as at start.
+               ObjectManager.ClearAllObjects()
+               form.OptionsMenuItem.PerformClick()
            End Sub)
     End Sub
 
