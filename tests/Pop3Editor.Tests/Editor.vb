@@ -12,7 +12,7 @@ Public Module Editor
     Private started As New ManualResetEvent(False)
     Private uiThread As Thread
     Private main As fmain
-    ''' <summary>The selected slot when the editor is first shown, before any test acts.</summary>
+    ''' <summary>The selected slot when the editor has loaded, before any test acts.</summary>
     Public SelectionAtStart As Integer
 
     Public ReadOnly Property Form As fmain
@@ -31,10 +31,11 @@ Public Module Editor
         uiThread = New Thread(Sub()
                                   ' My.Forms keeps one default instance per thread: this is the UI thread's.
                                   main = My.Forms.fmain
-                                  AddHandler main.Shown, Sub()
-                                                             SelectionAtStart = ObjectManager.Selection.ObjectIndex
-                                                             started.Set()
-                                                         End Sub
+                                  ' Load, after the form's own Load handler: a wait for Shown stalled now and then under Mono.
+                                  AddHandler main.Load, Sub()
+                                                            SelectionAtStart = ObjectManager.Selection.ObjectIndex
+                                                            started.Set()
+                                                        End Sub
                                   Application.Run(main)
                               End Sub)
         uiThread.SetApartmentState(ApartmentState.STA)

@@ -115,12 +115,14 @@ Public Class LevelFileTests
     <Fact>
     Public Sub CancelInTheSaveDialogWritesNothing()
         Dim form As fmain = Editor.Form
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "pop3editor-cancelled.dat")
-        IO.File.Delete(path)
+        ' An empty folder: Mono's dialog can deadlock when it is closed while it draws image thumbnails.
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+        Dim path As String = IO.Path.Combine(folder, "level.dat")
         ' As after a Save to that file.
         Ui(Sub() form.SaveDialog.FileName = path)
         Answered(Sub() form.SaveMenuItem.PerformClick())
         Assert.False(IO.File.Exists(path))
+        IO.Directory.Delete(folder)
     End Sub
 
     <Fact>

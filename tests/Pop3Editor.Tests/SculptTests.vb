@@ -153,20 +153,13 @@ Public Class SculptTests
     End Sub
 
     <Fact>
-    Public Sub SoftPointPressFloodsToThePeakUnderTheBrushOnly()
+    Public Sub SoftPointPressFloodsToThePeakUnderTheBrushOnlyAndStoresTheLandscapeHeight()
         Dim form As fmain = Flat()
         Click(form.RadioButton1, form.RadioButton4)
         ' The spheres the Point brush leaves out stand at the raised corner.
         Ui(Sub() GameWorld.HeightDifference(0, 0, 543))
         Hold(form, MoveTo(form, 3200, 1920), MouseButtons.Left)
         Assert.True(Raw(100, 60) < 10)
-    End Sub
-
-    <Fact>
-    Public Sub SoftPressStoresTheRawCellOfTheLandscapeHeight()
-        Dim form As fmain = Flat()
-        Click(form.RadioButton1, form.RadioButton4)
-        Hold(form, MoveTo(form, 3200, 1920), MouseButtons.Left)
         Assert.Equal(CShort(Ground(100, 60) * 5 + 3), Raw(100, 60))
     End Sub
 
