@@ -238,22 +238,28 @@ Public Class SculptTests
         Ui(Sub()
                form.MainTabControl.SelectedTab = form.TabPage1
                Dim preview As Func(Of Integer, Integer, Color) = Function(x, y) DirectCast(form.PictureBox3.Image, Bitmap).GetPixel(x, y)
-               ' Horizontal: columns 0 to 63 are copied onto 127 down to 64.
+               ' Horizontal: columns 0 to 63 are copied onto 127 down to 64; 63 keeps its value and a bump at 64 is gone.
                GameWorld.HeightMap(10, 20) = 600
                GameWorld.HeightMap(120, 30) = 400
+               GameWorld.HeightMap(63, 50) = 300
+               GameWorld.HeightMap(64, 60) = 500
                form.RadioButton23.PerformClick()
                Assert.Equal({True, False}, {preview(64, 100) = Red, preview(100, 64) = Red})
                form.Button7.PerformClick()
                Assert.Equal({600S, 0S}, {GameWorld.HeightMap(117, 20), GameWorld.HeightMap(120, 30)})
+               Assert.Equal({300S, 300S, 0S, 0S}, {GameWorld.HeightMap(63, 50), GameWorld.HeightMap(64, 50), GameWorld.HeightMap(63, 60), GameWorld.HeightMap(64, 60)})
                Assert.Equal(119.4F, GameWorld.Land.GetHeight(117 * 32, 20 * 32), 3)
                Assert.Equal(Color.FromArgb(255, 74, 50, 33), DirectCast(form.PictureBox1.Image, Bitmap).GetPixel(117, 20))
-               ' Vertical: rows 0 to 64, and the scenery on them, are copied across the middle row.
+               ' Vertical: rows 0 to 63, and the scenery on them, are copied onto 127 down to 64.
                GameWorld.HeightMap(117, 20) = 0
+               GameWorld.HeightMap(50, 63) = 300
+               GameWorld.HeightMap(60, 64) = 500
                ObjectManager.CreateObject(ObjectManager.E_ObjectClass.OT_Scenery, 1, 100, 40, 0)
                form.RadioButton22.PerformClick()
                Assert.Equal({True, False}, {preview(100, 64) = Red, preview(64, 100) = Red})
                form.Button7.PerformClick()
                Assert.Equal(600S, GameWorld.HeightMap(10, 107))
+               Assert.Equal({300S, 300S, 0S, 0S}, {GameWorld.HeightMap(50, 63), GameWorld.HeightMap(50, 64), GameWorld.HeightMap(60, 63), GameWorld.HeightMap(60, 64)})
                Assert.Contains(GameWorld.Objects.Take(ObjectManager.LastObjectIndex + 1), Function(o) Not o.IsFree AndAlso o.Mesh.GetPosition().z = 215 * 16 + 8)
                ' Four-way: the top-left quadrant is copied into all four.
                ObjectManager.ClearAllObjects()
@@ -262,25 +268,6 @@ Public Class SculptTests
                Assert.Equal({True, False}, {preview(64, 30) = Red, preview(64, 100) = Red})
                form.Button7.PerformClick()
                Assert.Equal({600S, 600S, 600S}, {GameWorld.HeightMap(117, 20), GameWorld.HeightMap(10, 107), GameWorld.HeightMap(117, 107)})
-           End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub MirrorsKeepTheSourceHalfAndCopyItOntoTheOther()
-        Dim form As fmain = Flat()
-        Ui(Sub()
-               form.MainTabControl.SelectedTab = form.TabPage1
-               ' Column (row) 63 keeps its value and gives it to 64; a bump at 64 is gone.
-               GameWorld.HeightMap(63, 30) = 300
-               GameWorld.HeightMap(64, 40) = 500
-               form.RadioButton23.PerformClick()
-               form.Button7.PerformClick()
-               Assert.Equal({300S, 300S, 0S, 0S}, {GameWorld.HeightMap(63, 30), GameWorld.HeightMap(64, 30), GameWorld.HeightMap(63, 40), GameWorld.HeightMap(64, 40)})
-               GameWorld.HeightMap(30, 63) = 300
-               GameWorld.HeightMap(40, 64) = 500
-               form.RadioButton22.PerformClick()
-               form.Button7.PerformClick()
-               Assert.Equal({300S, 300S, 0S, 0S}, {GameWorld.HeightMap(30, 63), GameWorld.HeightMap(30, 64), GameWorld.HeightMap(40, 63), GameWorld.HeightMap(40, 64)})
            End Sub)
     End Sub
 
