@@ -41,11 +41,7 @@ Public Class BlockEditorForm
             startY = ToCell(e.Y, MapPicture.Height)
         ElseIf e.Button = MouseButtons.Right Then
             ' A block that runs past the map's edge raises in PasteAt.
-            Try
-                EngineContext.SharedState.PasteAt(ToCell(e.X, MapPicture.Width), ToCell(e.Y, MapPicture.Height))
-            Catch ex As Exception
-                TextureLoader.ShowError("Paste block", ex)
-            End Try
+            Reported("Paste block", Sub() EngineContext.SharedState.PasteAt(ToCell(e.X, MapPicture.Width), ToCell(e.Y, MapPicture.Height)))
         End If
     End Sub
 
@@ -67,26 +63,26 @@ Public Class BlockEditorForm
     End Sub
 
     Private Sub FlipBlockRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlipRowsButton.Click
-        Try
-            EngineContext.SharedState.FlipRows()
-        Catch ex As Exception
-            TextureLoader.ShowError("Flip rows", ex)
-        End Try
+        Reported("Flip rows", Sub() EngineContext.SharedState.FlipRows())
     End Sub
 
     Private Sub FlipBlockColumns(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlipColumnsButton.Click
-        Try
-            EngineContext.SharedState.FlipColumns()
-        Catch ex As Exception
-            TextureLoader.ShowError("Flip columns", ex)
-        End Try
+        Reported("Flip columns", Sub() EngineContext.SharedState.FlipColumns())
     End Sub
 
     Private Sub RotateBlock(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateButton.Click
+        Reported("Rotate block", Sub() EngineContext.SharedState.Rotate())
+    End Sub
+
+    ''' <summary>
+    ''' Runs a block step and reports its error in the error window, so the program goes on: a paste
+    ''' past the map's edge, or a flip or rotate before any block is copied.
+    ''' </summary>
+    Private Sub Reported(ByVal title As String, ByVal stepToRun As Action)
         Try
-            EngineContext.SharedState.Rotate()
+            stepToRun()
         Catch ex As Exception
-            TextureLoader.ShowError("Rotate block", ex)
+            TextureLoader.ShowError(title, ex)
         End Try
     End Sub
 
