@@ -536,9 +536,10 @@ Partial Friend Module ObjectManager
 
     Public Sub ReleaseObject(ByVal index As Integer)
         ' Freeing only happens when a mesh is present. The slot then becomes reusable by
-        ' AllocateSlot, and its mesh reference is dropped without Destroy.
+        ' AllocateSlot, and its mesh is destroyed, as in ClearAllObjects.
         If GameWorld.Objects(index).Mesh IsNot Nothing Then
             GameWorld.Objects(index).IsFree = True
+            GameWorld.Objects(index).Mesh.Destroy()
             GameWorld.Objects(index).Mesh = Nothing
         End If
 
@@ -774,7 +775,7 @@ Partial Friend Module ObjectManager
 
     Public Sub ClearAllObjects()
         ' The array size and LastObjectIndex are kept, so AllocateSlot reuses these slots instead
-        ' of growing. Unlike ReleaseObject, this destroys the meshes.
+        ' of growing. Like ReleaseObject, this destroys the meshes.
         For k As Integer = 0 To LastObjectIndex
             If Not GameWorld.Objects(k).IsFree Then
                 GameWorld.Objects(k).IsFree = True

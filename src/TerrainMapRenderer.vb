@@ -140,9 +140,10 @@ Partial Public NotInheritable Class TerrainMapRenderer
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
-                                ' Followers mirror PosX directly, without the /16 used for scenery
-                                ' positions.
-                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ModelType, ObjectManager.E_FollowerTypes), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosX), CInt(GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
+                                ' Followers mirror their tile, TileX, directly, without the /16 used
+                                ' for scenery, and SpawnObject gives the copy the original's class,
+                                ' type and owner.
+                                ObjectManager.SpawnObject(GameWorld.Objects(keptObjects(index)), 256 - GameWorld.Objects(keptObjects(index)).TileX, GameWorld.Objects(keptObjects(index)).TileZ)
                                 keptObjects(index) = -1
                             End If
                         End If
@@ -178,7 +179,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
-                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ModelType, ObjectManager.E_FollowerTypes), CInt(GameWorld.Objects(keptObjects(index)).PosX), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
+                                ObjectManager.SpawnObject(GameWorld.Objects(keptObjects(index)), GameWorld.Objects(keptObjects(index)).TileX, 256 - GameWorld.Objects(keptObjects(index)).TileZ)
                                 keptObjects(index) = -1
                             End If
                         End If
@@ -216,7 +217,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
-                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ModelType, ObjectManager.E_FollowerTypes), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosX), CInt(GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
+                                ObjectManager.SpawnObject(GameWorld.Objects(keptObjects(index)), 256 - GameWorld.Objects(keptObjects(index)).TileX, GameWorld.Objects(keptObjects(index)).TileZ)
                                 keptObjects(index) = -1
                             End If
                         End If
@@ -254,7 +255,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                                 keptObjects(index) = -1
                             End If
                             If keptObjects(index) <> -1 AndAlso GameWorld.Objects(keptObjects(index)).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers Then
-                                FollowerSprites.CreateFollower(CType(GameWorld.Objects(keptObjects(index)).ModelType, ObjectManager.E_FollowerTypes), CInt(GameWorld.Objects(keptObjects(index)).PosX), CInt(256.0F - GameWorld.Objects(keptObjects(index)).PosZ), CInt(GameWorld.Objects(keptObjects(index)).Owner), False, -1)
+                                ObjectManager.SpawnObject(GameWorld.Objects(keptObjects(index)), GameWorld.Objects(keptObjects(index)).TileX, 256 - GameWorld.Objects(keptObjects(index)).TileZ)
                                 keptObjects(index) = -1
                             End If
                         End If

@@ -53,8 +53,12 @@ Public Class LevelFileTests
         Dim saved() As String = Ui(Function() Level())
 
         Ui(Sub()
-               form.OptionsMenuItem.PerformClick()
+               ' A row selected before Open, on the General tab: the file's objects take the level's place.
+               form.MainTabControl.SelectedTab = form.SecondTabPage
+               form.DetailTabControl.SelectedTab = form.HeaderTabPage
+               form.ListBox1.SelectedIndex = 1
                GameWorld.LoadBedFile(path)
+               Assert.Equal(-1, ObjectManager.Selection.ObjectIndex)
            End Sub)
         Assert.Equal(saved, Ui(Function() Level()))
         Assert.Equal(grid, Ui(Function() GameWorld.HeightMap))

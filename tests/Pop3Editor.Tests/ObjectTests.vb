@@ -156,10 +156,12 @@ Public Class ObjectTests
         Ui(Sub()
                ' The building's row, then the follower's, each while other rows are listed.
                For Each slot As Integer In {1, 2}
+                   Dim mesh As MTV3D65.TVMesh = Obj(slot).Mesh
                    form.ListBox1.SelectedIndex = 1
                    form.DeleteItemButton.PerformClick()
                    Assert.True(Obj(slot).IsFree)
                    Assert.Null(Obj(slot).Mesh)
+                   Assert.False(mesh.IsEnabled())
                Next
                Assert.False(Obj(0).IsFree)
                Assert.StartsWith("0", form.ListBox1.Items.Cast(Of Object).Single().ToString())

@@ -272,7 +272,7 @@ Public Class SculptTests
     End Sub
 
     <Fact>
-    Public Sub MirroredSceneryStandsAtTheMirroredCellOfItsOriginal()
+    Public Sub MirroredSceneryAndFollowersStandAtTheMirroredCellOfTheirOriginal()
         Dim form As fmain = Flat()
         Ui(Sub()
                form.MainTabControl.SelectedTab = form.TabPage1
@@ -290,6 +290,12 @@ Public Class SculptTests
                form.RadioButton21.PerformClick()
                form.Button7.PerformClick()
                Assert.Equal("194,41 61,41 194,214 61,214", cells())
+               ' A follower's tile x goes to 256 - x, with its class, type and owner.
+               ObjectManager.ClearAllObjects()
+               ObjectManager.SpawnObject(New GameWorld.ObjectRecord With {.ObjectClass = ObjectManager.E_ObjectClass.OT_Followers, .ModelType = ObjectManager.E_FollowerTypes.Brave, .Owner = 2}, 195, 116)
+               form.RadioButton23.PerformClick()
+               form.Button7.PerformClick()
+               Assert.Equal({"OT_Followers 2 2 195 116", "OT_Followers 2 2 61 116"}, From o In GameWorld.Objects.Take(ObjectManager.LastObjectIndex + 1) Where Not o.IsFree Select String.Join(" ", o.ObjectClass, o.ModelType, o.Owner, o.TileX, o.TileZ))
                ' File > New leaves the object table at one free slot, as at start.
                ObjectManager.ClearAllObjects()
                form.OptionsMenuItem.PerformClick()
