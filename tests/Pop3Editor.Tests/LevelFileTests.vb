@@ -53,10 +53,12 @@ Public Class LevelFileTests
         Dim saved() As String = Ui(Function() Level())
 
         Ui(Sub()
+               form.OptionsMenuItem.PerformClick()
                ' A row selected before Open, on the General tab: the file's objects take the level's place.
+               Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Scenery, .ModelType = 2}, 1, 1)
                form.MainTabControl.SelectedTab = form.SecondTabPage
                form.DetailTabControl.SelectedTab = form.HeaderTabPage
-               form.ListBox1.SelectedIndex = 1
+               form.ListBox1.SelectedIndex = 0
                GameWorld.LoadBedFile(path)
                Assert.Equal(-1, ObjectManager.Selection.ObjectIndex)
            End Sub)
