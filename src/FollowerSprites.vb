@@ -55,6 +55,8 @@ Module FollowerSprites
         t = ObjectManager.AllocateSlot()
         GameWorld.Objects(t).TileX = xt
         GameWorld.Objects(t).TileZ = yt
+        GameWorld.Objects(t).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers
+        GameWorld.Objects(t).ModelType = newtyp
         ' Wildmen use one shared texture whatever the owner; any type not tested below leaves o at
         ' 0.
         If newtyp = ObjectManager.E_FollowerTypes.Wildman Then

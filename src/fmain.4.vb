@@ -282,6 +282,7 @@ Partial Public Class fmain
     ''' </summary>
     Private Sub RunScriptClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         ObjectManager.ClearAllObjects()
+        ObjectManager.ClearSelection()
 
         RefreshTimer.Enabled = True
         Button5.Enabled = False

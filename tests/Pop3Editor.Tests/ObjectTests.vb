@@ -223,6 +223,7 @@ Public Class ObjectTests
         Dim form As fmain = Fresh()
         Spawn(1, 1, 1, 100, 100)
         Ui(Sub()
+               form.ListBox1.SelectedIndex = 0
                form.MainTabControl.SelectedTab = form.TabPage1
                GameWorld.HeightMap(40, 70) = 1000
                ' The script button's file dialog is modal: the script text is stored as it stores it.
@@ -235,6 +236,7 @@ Public Class ObjectTests
                Assert.Equal(-5, GameWorld.HeightMap(40, 70))
                Assert.Equal(-1.6F, GameWorld.Land.GetHeight(40 * 32, 70 * 32), 3)
                Assert.True(Obj(0).IsFree)
+               Assert.Equal(-1, ObjectManager.Selection.ObjectIndex)
                Assert.Equal(0, form.ListBox1.Items.Count)
            End Sub)
         Wait(500)
@@ -243,7 +245,7 @@ Public Class ObjectTests
     End Sub
 
     <Fact>
-    Public Sub PlacedScriptObjectsGetTheirRecordBesideTheScenery()
+    Public Sub PlacedScriptObjectsGetTheirRecordBesideTheSceneryAndFollowersTheirClassAndType()
         Fresh()
         Ui(Sub()
                TextureLoader.Store.PlayerCount = 0
@@ -258,6 +260,9 @@ Public Class ObjectTests
                    Assert.Equal(Obj(0).PosZ, .PosZ)
                    Assert.Equal(30.0F, .Angle)
                End With
+               GetType(MapGenerator).GetMethod("PlaceObject", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(TextureLoader.Store, New Object() {20, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Shaman, 1})
+               Assert.Equal(ObjectManager.E_ObjectClass.OT_Followers, Obj(2).ObjectClass)
+               Assert.Equal(CInt(ObjectManager.E_FollowerTypes.Shaman), Obj(2).ModelType)
            End Sub)
     End Sub
 
