@@ -150,7 +150,6 @@ Module GameWorld
                 UpdateHeightmap(0, 0, -1, -1)
                 RefreshLandscape(0, 0, -1, -1)
                 ObjectManager.ClearAllObjects()
-                ObjectManager.ClearSelection()
                 Do While reader.BaseStream.Position < reader.BaseStream.Length
                     FromRecord(reader.ReadBytes(RecordSize))
                 Loop

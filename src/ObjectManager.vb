@@ -775,7 +775,7 @@ Partial Friend Module ObjectManager
 
     Public Sub ClearAllObjects()
         ' The array size and LastObjectIndex are kept, so AllocateSlot reuses these slots instead
-        ' of growing. Like ReleaseObject, this destroys the meshes.
+        ' of growing. Like ReleaseObject, this destroys the meshes. Nothing is selected after it.
         For k As Integer = 0 To LastObjectIndex
             If Not GameWorld.Objects(k).IsFree Then
                 GameWorld.Objects(k).IsFree = True
@@ -789,6 +789,7 @@ Partial Friend Module ObjectManager
             End If
         Next
         My.Forms.fmain.ListBox1.Items.Clear()
+        ClearSelection()
     End Sub
 
     Public Sub SnapToLand(ByVal minX As Integer, ByVal minZ As Integer, ByVal maxX As Integer, ByVal maxZ As Integer)

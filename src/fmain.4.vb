@@ -136,7 +136,6 @@ Partial Public Class fmain
         ReDim GameWorld.Objects(0)
         GameWorld.Objects(0).IsFree = True
         ObjectManager.LastObjectIndex = 0
-        ObjectManager.ClearSelection()
 
         Dim X, Y As Integer
         ' Sets the height difference of every cell in the 128 x 128 grid to 0.
@@ -282,7 +281,6 @@ Partial Public Class fmain
     ''' </summary>
     Private Sub RunScriptClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         ObjectManager.ClearAllObjects()
-        ObjectManager.ClearSelection()
 
         RefreshTimer.Enabled = True
         Button5.Enabled = False
