@@ -57,6 +57,7 @@ Module FollowerSprites
         GameWorld.Objects(t).TileZ = yt
         GameWorld.Objects(t).ObjectClass = ObjectManager.E_ObjectClass.OT_Followers
         GameWorld.Objects(t).ModelType = newtyp
+        GameWorld.Objects(t).IsFree = False
         ' Wildmen use one shared texture whatever the owner; any type not tested below leaves o at
         ' 0.
         If newtyp = ObjectManager.E_FollowerTypes.Wildman Then

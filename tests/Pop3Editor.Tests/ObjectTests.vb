@@ -245,7 +245,7 @@ Public Class ObjectTests
     End Sub
 
     <Fact>
-    Public Sub PlacedScriptObjectsGetTheirRecordBesideTheSceneryAndFollowersTheirClassAndType()
+    Public Sub PlacedScriptObjectsGetTheirRecordBesideTheSceneryAndFollowersTheirClassTypeAndOwnSlot()
         Fresh()
         Ui(Sub()
                TextureLoader.Store.PlayerCount = 0
@@ -260,9 +260,19 @@ Public Class ObjectTests
                    Assert.Equal(Obj(0).PosZ, .PosZ)
                    Assert.Equal(30.0F, .Angle)
                End With
-               GetType(MapGenerator).GetMethod("PlaceObject", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(TextureLoader.Store, New Object() {20, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Shaman, 1})
+               Dim placeObject As MethodInfo = GetType(MapGenerator).GetMethod("PlaceObject", BindingFlags.Instance Or BindingFlags.NonPublic)
+               placeObject.Invoke(TextureLoader.Store, New Object() {20, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Shaman, 1})
                Assert.Equal(ObjectManager.E_ObjectClass.OT_Followers, Obj(2).ObjectClass)
                Assert.Equal(CInt(ObjectManager.E_FollowerTypes.Shaman), Obj(2).ModelType)
+
+               ' After a clear, each follower takes a freed slot of its own and keeps it.
+               ObjectManager.ClearAllObjects()
+               placeObject.Invoke(TextureLoader.Store, New Object() {20, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Brave, 1})
+               placeObject.Invoke(TextureLoader.Store, New Object() {21, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Warrior, 1})
+               Assert.False(Obj(0).IsFree)
+               Assert.Equal(CInt(ObjectManager.E_FollowerTypes.Brave), Obj(0).ModelType)
+               Assert.False(Obj(1).IsFree)
+               Assert.Equal(CInt(ObjectManager.E_FollowerTypes.Warrior), Obj(1).ModelType)
            End Sub)
     End Sub
 
