@@ -183,7 +183,7 @@ Module BuildingPlacer
                 GameWorld.Objects(index).Mesh.SetPosition((tileX * 32) + (GameWorld.Objects(index).Width * 16), GameWorld.Land.GetHeight((tileX * 32) + (GameWorld.Objects(index).Width * 16), (tileZ * 32) + (GameWorld.Objects(index).Depth * 16)), (tileZ * 32) + (GameWorld.Objects(index).Depth * 16))
                 GameWorld.Objects(index).Rotation = rotation
 
-            Case ObjectManager.E_BuildingTypes.BoatHut
+            Case ObjectManager.E_BuildingTypes.BoatHut, ObjectManager.E_BuildingTypes.BalloonHut
                 GameWorld.Objects(index).Mesh.SetShadowCast(True, EngineContext.FrameIndex)
                 GameWorld.Objects(index).Mesh.SetRotation(0.0, (rotation * 1.570785), 0.0)
                 GameWorld.Objects(index).TileX = tileX
@@ -203,8 +203,8 @@ Module BuildingPlacer
                 GameWorld.Objects(index).Rotation = rotation
         End Select
 
-        ' This must run after the Select because it reads Width and Depth set there. BalloonHut
-        ' has no case, so its tile, size and position are not set in this method.
+        ' This must run after the Select because it reads Width and Depth set there. The balloon
+        ' hut shares the boat hut's case.
         GameWorld.OccupyCells(index, tileX, tileZ, GameWorld.Objects(index).Width, GameWorld.Objects(index).Depth)
 
         ' These render settings apply to every building type and share the "trees" material.

@@ -82,9 +82,9 @@ Module FollowerSprites
             o = EngineContext.Globals.GetTex("mesh_shaman" + ObjectManager._labelNames(newowner))
         End If
         ' Tiles are 16 world units apart and x is mirrored from the land width. For xt = 2, yt = 3
-        ' the billboard stands at x = width - 52, z = 106.
+        ' the billboard stands at x = width - 52, z = 106, on the ground there.
         GameWorld.Objects(t).Mesh = EngineContext.Scene.CreateBillboard(o, GameWorld.Land.GetLandRealWidth - 20 - xt * 16 _
-                               , GameWorld.Land.GetHeight(xt * 16, yt * 16), yt * 16 + 58, 64, 64, "Follower" + CStr(t))
+                               , GameWorld.Land.GetHeight(GameWorld.Land.GetLandRealWidth - 20 - xt * 16, yt * 16 + 58), yt * 16 + 58, 64, 64, "Follower" + CStr(t))
         GameWorld.Objects(t).Mesh.SetLightingMode(CONST_TV_LIGHTINGMODE.TV_LIGHTING_NORMAL)
         GameWorld.Objects(t).Mesh.SetCullMode(CONST_TV_CULLING.TV_BACK_CULL)
         GameWorld.Objects(t).Owner = newowner

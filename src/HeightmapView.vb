@@ -170,7 +170,8 @@ Public NotInheritable Class HeightmapView
     'flip the image
     Sub Rotate()
         ' Swaps the block's axes, so two calls restore the original layout. selWidth and selHeight
-        ' keep their copied values, and TileSetFlip records which layout Mit has.
+        ' are the copied block's upper bounds, read from Mit in the layout TileSetFlip records.
+        Dim selWidth As Integer = Mit.GetUpperBound(TileSetFlip), selHeight As Integer = Mit.GetUpperBound(1 - TileSetFlip)
         Dim result(,) As Integer
         Dim sf As System.Drawing.Bitmap
         Dim f As Integer
@@ -222,6 +223,7 @@ Public NotInheritable Class HeightmapView
     ''' Draws the current block into any picture box, using a new bitmap on each call.
     ''' </summary>
     Sub DrawTo(ByVal pb As System.Windows.Forms.PictureBox)
+        Dim selWidth As Integer = Mit.GetUpperBound(0), selHeight As Integer = Mit.GetUpperBound(1)
         Dim px As Integer 'pixel left right coordinates
         Dim py As Integer 'pixel up down coordinates
         Dim f As Integer

@@ -615,8 +615,8 @@ NextCell:
             Next x
         Loop Until sorted
 
-        ' Land share is measured against 16000 cells: 4000 land cells report 25.
-        Summary = Summary & StringResolver.DecodeString(1445700508) & mLandCells & StringResolver.DecodeString(1445700498) & (mLandCells * 100 \ 16000) & StringResolver.DecodeString(1445700491)
+        ' Land share is measured against the 16384 cells of the map: 4096 land cells report 25.
+        Summary = Summary & StringResolver.DecodeString(1445700508) & mLandCells & StringResolver.DecodeString(1445700498) & (mLandCells * 100 \ 16384) & StringResolver.DecodeString(1445700491)
         Summary = Summary & StringResolver.DecodeString(1445700542) & mIslandCount & StringResolver.DecodeString(1445696203)
 
         ' Always lists four islands. Slots past mIslandCount still hold 0 from the clearing loop.
@@ -997,10 +997,10 @@ NextCell:
                         LogText &= StringResolver.DecodeString(1445699676)
                         ' Picks one of the three variant ranges (parameters 6, 7 or 8) with equal
                         ' odds.
-                        objectChoice = RandomRange(1, 3)
-                        If objectChoice = 1 Then objectChoice = RandomRange(CInt(mParams(6, 0)), CInt(mParams(6, 1)))
-                        If objectChoice = 2 Then objectChoice = RandomRange(CInt(mParams(7, 0)), CInt(mParams(7, 1)))
-                        If objectChoice = 3 Then objectChoice = RandomRange(CInt(mParams(8, 0)), CInt(mParams(8, 1)))
+                        Dim rangeChoice As Integer = RandomRange(1, 3)
+                        If rangeChoice = 1 Then objectChoice = RandomRange(CInt(mParams(6, 0)), CInt(mParams(6, 1)))
+                        If rangeChoice = 2 Then objectChoice = RandomRange(CInt(mParams(7, 0)), CInt(mParams(7, 1)))
+                        If rangeChoice = 3 Then objectChoice = RandomRange(CInt(mParams(8, 0)), CInt(mParams(8, 1)))
                         PlaceObjects(RandomRange(CInt(mParams(1, 0)), CInt(mParams(1, 1))), RandomRange(CInt(mParams(2, 0)), CInt(mParams(2, 1))), RandomRange(CInt(mParams(3, 0)), CInt(mParams(3, 1))), RandomRange(CInt(mParams(4, 0)), CInt(mParams(4, 1))), RandomRange(CInt(mParams(5, 0)), CInt(mParams(5, 1))), objectChoice, RandomRange(CInt(mParams(9, 0)), CInt(mParams(9, 1))), RandomRange(CInt(mParams(10, 0)), CInt(mParams(10, 1))), RandomRange(CInt(mParams(11, 0)), CInt(mParams(11, 1))), RandomRange(CInt(mParams(12, 0)), CInt(mParams(12, 1))))
                     Case StringResolver.DecodeString(1445699649)
                         ParseParams(Mid(mCurrentLine, 8), lineNo)

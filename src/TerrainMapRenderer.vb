@@ -24,6 +24,8 @@ Partial Public NotInheritable Class TerrainMapRenderer
     ''' outline of the region RotateTerrain copies for the current MapMode.
     ''' </summary>
     Public Sub RenderMapImages()
+        ' The bitmaps of the last call are disposed once the boxes show the new ones.
+        Dim oldPreview As Bitmap = previewImage, oldMap As Bitmap = mapImage
         previewImage = New Bitmap(128, 128)
         mapImage = New Bitmap(128, 128)
         For column As Integer = 0 To 127
@@ -82,6 +84,8 @@ Partial Public NotInheritable Class TerrainMapRenderer
                 Next
         End Select
         My.Forms.fmain.GetPictureBox3().Image = previewImage
+        If oldMap IsNot Nothing Then oldMap.Dispose()
+        If oldPreview IsNot Nothing Then oldPreview.Dispose()
     End Sub
 
     ''' <summary>

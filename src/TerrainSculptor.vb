@@ -630,7 +630,8 @@ Public NotInheritable Class TerrainSculptor
         Dim posX As Single
         Dim newHeight As Single
         Dim posZ As Single
-        Dim peak As Single
+        ' Starts below any ground, so the peak is the brush's own ground, also under water.
+        Dim peak As Single = Single.MinValue
 
         Dim maxX As Integer
         Dim maxZ As Integer

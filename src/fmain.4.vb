@@ -51,12 +51,12 @@ Partial Public Class fmain
             Dim filepath As String = OpenDialog.FileName
             ' Derives a second path by replacing every match in the file path, case-sensitive,
             ' starting at the first character. The load below always uses the chosen file. The
-            ' save only happens if the derived file already exists.
+            ' derived file is loaded too, and only if it already exists.
             Dim mapstr As String = Replace(filepath, StringResolver.DecodeString(1445696677), StringResolver.DecodeString(1445696344), 1, -1, CompareMethod.Binary)
 
             Call GameWorld.LoadBedFile(filepath)
             If IO.File.Exists(mapstr) = True Then
-                GameWorld.SaveMapData(mapstr)
+                GameWorld.LoadBedFile(mapstr)
             End If
         End If
     End Sub

@@ -48,6 +48,22 @@ Public Class BlockEditorTests
     End Sub
 
     <Fact>
+    Public Sub AClearOfAnotherSizeLeavesTheCopiedBlockWhole()
+        Dim blocks As BlockEditorForm = Open()
+        Drag(blocks, 10, 20, 12, 21)
+        Ui(Sub()
+               ' A drag always copies the region it outlines, so the view is called for a clear of one cell.
+               EngineContext.SharedState.ClearSelection(100, 100, 100, 100)
+               blocks.RotateButton.PerformClick()
+               Assert.Equal(New Size(2, 3), blocks.SelectionPicture.Image.Size)
+               Using box As New PictureBox()
+                   EngineContext.SharedState.DrawTo(box)
+                   Assert.Equal(New Size(2, 3), box.Image.Size)
+               End Using
+           End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ClearZeroesTheOutlinedCellsOnly()
         Dim blocks As BlockEditorForm = Open()
         Drag(blocks, 10, 20, 11, 21)

@@ -80,4 +80,22 @@ Public Module Editor
         Assert.True(result.IsCompleted)
         Form.EndInvoke(result)
     End Sub
+
+    ''' <summary>Runs a step that shows the file dialog and picks the file in it, as a user types its name and presses the button.</summary>
+    Public Sub Chosen(ByVal action As Action, ByVal dialog As FileDialog, ByVal path As String)
+        ' Mono's own dialog window, name box and Open button.
+        Dim part As Func(Of String, Object) = Function(name) GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+        Dim result As IAsyncResult = Form.BeginInvoke(action)
+        For tries As Integer = 1 To 100
+            If result.IsCompleted Then Exit For
+            Thread.Sleep(100)
+            Ui(Sub()
+                   If Not CType(part("form"), System.Windows.Forms.Form).Visible Then Return
+                   CType(part("fileNameComboBox"), ComboBox).Text = path
+                   CType(part("openSaveButton"), Button).PerformClick()
+               End Sub)
+        Next
+        Assert.True(result.IsCompleted)
+        Form.EndInvoke(result)
+    End Sub
 End Module

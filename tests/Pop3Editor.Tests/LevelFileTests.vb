@@ -119,7 +119,7 @@ Public Class LevelFileTests
     End Sub
 
     <Fact>
-    Public Sub CancelInTheSaveDialogWritesNothing()
+    Public Sub CancelInTheSaveOrScriptDialogChangesNothing()
         Dim form As fmain = Editor.Form
         ' An empty folder: Mono's dialog can deadlock when it is closed while it draws image thumbnails.
         Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
@@ -128,20 +128,39 @@ Public Class LevelFileTests
         Ui(Sub() form.SaveDialog.FileName = path)
         Answered(Sub() form.SaveMenuItem.PerformClick())
         Assert.False(IO.File.Exists(path))
+        ' The script button shares the Open dialog: after File > Open picked a level, a cancel keeps the script.
+        Dim script As Reflection.FieldInfo = GetType(fmain).GetField("_scriptSource", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        IO.File.WriteAllText(path, "level")
+        Ui(Sub()
+               form.MainTabControl.SelectedTab = form.TabPage1
+               form.OpenDialog.FileName = path
+               script.SetValue(form, "script")
+           End Sub)
+        Answered(Sub() form.Button6.PerformClick())
+        Assert.Equal("script", Ui(Function() script.GetValue(form)))
+        IO.File.Delete(path)
         IO.Directory.Delete(folder)
     End Sub
 
     <Fact>
     Public Sub FileThatIsNoLevelIsReportedAndChangesNothing()
         Dim form As fmain = Editor.Form
-        Dim path As String = IO.Path.GetTempFileName()
+        ' An empty folder, as in the Cancel test.
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+        Dim path As String = IO.Path.Combine(folder, "level.dat")
         For Each size As Integer In {100, 128 * 128 * 2 + 54}
-            IO.File.WriteAllBytes(path, New Byte(size - 1) {})
+            Dim data() As Byte = Enumerable.Repeat(CByte(7), size).ToArray()
+            IO.File.WriteAllBytes(path, data)
             Ui(Sub()
+                   form.OpenDialog.InitialDirectory = folder
                    form.OptionsMenuItem.PerformClick()
                    GameWorld.HeightDifference(7, 8, 20)
                    Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Scenery, .ModelType = 3}, 4, 4)
-                   GameWorld.LoadBedFile(path)
+               End Sub)
+            ' File > Open, and the file picked in its dialog: the file itself stays as it was too.
+            Chosen(Sub() form.OpenMenuItem.PerformClick(), form.OpenDialog, path)
+            Assert.Equal(data, IO.File.ReadAllBytes(path))
+            Ui(Sub()
                    Assert.True(My.Forms.frmError.Visible)
                    Assert.Contains(path, My.Forms.frmError.ErrorDetails.Text)
                    My.Forms.frmError.Visible = False
@@ -151,6 +170,7 @@ Public Class LevelFileTests
         Next
         Ui(Sub() form.OptionsMenuItem.PerformClick())
         IO.File.Delete(path)
+        IO.Directory.Delete(folder)
     End Sub
 
 End Class

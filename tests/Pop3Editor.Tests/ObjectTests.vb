@@ -79,12 +79,17 @@ Public Class ObjectTests
     <Fact>
     Public Sub SpawnPlacesOneObjectOfEachClassUnderTheNextClickAndListsIt()
         Dim form As fmain = Fresh()
+        ' Raised ground under the first click, where the follower stands.
+        Dim hill As New Point(CInt(LandAt(100, 100).X / 32), CInt(LandAt(100, 100).Y / 32))
+        Ui(Sub() GameWorld.HeightDifference(hill.X, hill.Y, 503))
         Spawn(1, 1, 1, 100, 100)
         Assert.False(Ui(Function() InputHandler.IsBuildingPending))
         Spawn(2, 0, 2, 300, 100)
         Spawn(5, 8, 3, 100, 300)
         Spawn(6, 5, 0, 300, 300)
         Spawn(6, 0, 0, 200, 200)
+        ' A balloon hut (row 10).
+        Spawn(2, 10, 1, 200, 300)
         Ui(Sub()
                Dim expected(,) As Integer = {{1, 2, 1}, {2, 1, 2}, {5, 9, 3}, {6, 6, 0}}
                For slot As Integer = 0 To 3
@@ -100,8 +105,17 @@ Public Class ObjectTests
                ' A Light has no mesh to place; its record lies under the click.
                Assert.InRange(Obj(4).PosX, LandAt(200, 200).X - 8, LandAt(200, 200).X + 8)
                Assert.InRange(Obj(4).PosZ, LandAt(200, 200).Y - 8, LandAt(200, 200).Y + 8)
+               Dim follower As MTV3D65.TV_3DVECTOR = Obj(0).Mesh.GetPosition()
+               Assert.True(follower.y > 10)
+               Assert.Equal(GameWorld.Land.GetHeight(follower.x, follower.z), follower.y)
+               GameWorld.HeightDifference(hill.X, hill.Y, 0)
+               ' The balloon hut takes its 3 x 3 tiles from the click, as the other huts do.
+               Assert.Equal(CInt(ObjectManager.E_BuildingTypes.BalloonHut), Obj(5).ModelType)
+               Assert.Equal(CInt(Int(LandAt(200, 300).X / 32)), Obj(5).TileX)
+               Assert.Equal(5, GameWorld.OccupiedCells(Obj(5).TileX + 2, Obj(5).TileZ + 2))
+               AssertUnder(5, LandAt(200, 300), 80)
                ' Followers, buildings and scenery write a row; a trigger does not.
-               Assert.Equal(3, form.ListBox1.Items.Count)
+               Assert.Equal(4, form.ListBox1.Items.Count)
                Assert.StartsWith("(0)", form.ListBox1.Items(0).ToString())
            End Sub)
     End Sub

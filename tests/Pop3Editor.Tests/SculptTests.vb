@@ -156,10 +156,14 @@ Public Class SculptTests
     Public Sub SoftPointPressFloodsToThePeakUnderTheBrushOnlyAndStoresTheLandscapeHeight()
         Dim form As fmain = Flat()
         Click(form.RadioButton1, form.RadioButton4)
-        ' The spheres the Point brush leaves out stand at the raised corner.
-        Ui(Sub() GameWorld.HeightDifference(0, 0, 543))
+        ' The spheres the Point brush leaves out stand at the raised corner; the ground under the
+        ' brush lies deep under water and floods from there.
+        Ui(Sub()
+               GameWorld.HeightDifference(0, 0, 543)
+               GameWorld.HeightDifference(100, 60, -500)
+           End Sub)
         Hold(form, MoveTo(form, 3200, 1920), MouseButtons.Left)
-        Assert.True(Raw(100, 60) < 10)
+        Assert.True(Ground(100, 60) < -100)
         Assert.Equal(CShort(Ground(100, 60) * 5 + 3), Raw(100, 60))
     End Sub
 
