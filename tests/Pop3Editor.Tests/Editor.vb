@@ -67,33 +67,31 @@ Public Module Editor
 
     ''' <summary>Runs a step that may show message boxes and closes them, so none is left waiting.</summary>
     Public Sub Answered(ByVal action As Action)
-        Dim result As IAsyncResult = Form.BeginInvoke(action)
-        For tries As Integer = 1 To 100
-            If result.IsCompleted Then Exit For
-            Thread.Sleep(100)
-            Ui(Sub()
-                   For Each open As System.Windows.Forms.Form In Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
-                       If open.Modal Then open.Close()
-                   Next
-               End Sub)
-        Next
-        Assert.True(result.IsCompleted)
-        Form.EndInvoke(result)
+        WhileRunning(action, Sub()
+                                 For Each open As System.Windows.Forms.Form In Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
+                                     If open.Modal Then open.Close()
+                                 Next
+                             End Sub)
     End Sub
 
     ''' <summary>Runs a step that shows the file dialog and picks the file in it, as a user types its name and presses the button.</summary>
     Public Sub Chosen(ByVal action As Action, ByVal dialog As FileDialog, ByVal path As String)
         ' Mono's own dialog window, name box and Open button.
         Dim part As Func(Of String, Object) = Function(name) GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+        WhileRunning(action, Sub()
+                                 If Not CType(part("form"), System.Windows.Forms.Form).Visible Then Return
+                                 CType(part("fileNameComboBox"), ComboBox).Text = path
+                                 CType(part("openSaveButton"), Button).PerformClick()
+                             End Sub)
+    End Sub
+
+    ''' <summary>Starts a step on the UI thread and, every 100 ms until it ends, runs the answer there, as its modal windows wait.</summary>
+    Private Sub WhileRunning(ByVal action As Action, ByVal answer As Action)
         Dim result As IAsyncResult = Form.BeginInvoke(action)
         For tries As Integer = 1 To 100
             If result.IsCompleted Then Exit For
             Thread.Sleep(100)
-            Ui(Sub()
-                   If Not CType(part("form"), System.Windows.Forms.Form).Visible Then Return
-                   CType(part("fileNameComboBox"), ComboBox).Text = path
-                   CType(part("openSaveButton"), Button).PerformClick()
-               End Sub)
+            Ui(answer)
         Next
         Assert.True(result.IsCompleted)
         Form.EndInvoke(result)
