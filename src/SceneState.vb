@@ -2,10 +2,10 @@ Imports System.Math
 Imports MTV3D65
 
 Public NotInheritable Class LightEngineHost
-    Private mySender As TVLightEngine
+    Private lightEngine As TVLightEngine
 
     Public Sub New()
-        mySender = New TVLightEngine()
+        lightEngine = New TVLightEngine()
     End Sub
 
     Private lastAlpha As Integer
