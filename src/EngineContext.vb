@@ -50,7 +50,7 @@ Module EngineContext
     ''' </summary>
     Public Sub SetupFromClass()
         Engine = New TVEngine()
-        Engine.Init3DWindowed(My.Forms.fmain.LogoPictureBox.Handle)
+        Engine.Init3DWindowed(My.Forms.fmain.renderPreview.Handle)
         Scene = New TVScene()
         TextureFactory = New TVTextureFactory()
         MaterialFactory = New TVMaterialFactory()

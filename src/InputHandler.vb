@@ -58,7 +58,7 @@ Module InputHandler
             Dim record As New GameWorld.ObjectRecord
             record.ObjectClass = CType(ObjectManager.PendingCountA, ObjectManager.E_ObjectClass)
             record.ModelType = ObjectManager.PendingCountB
-            record.Owner = Math.Max(My.Forms.fmain.EncryptionComboBox.SelectedIndex, 0)
+            record.Owner = Math.Max(My.Forms.fmain.objectPlayerOwnCombo.SelectedIndex, 0)
             ReDim record.Occupants(9)
             Dim width As Single = GameWorld.Land.GetLandRealWidth()
             ' Each call places its mesh from its own cells; these are the cells that put it here.

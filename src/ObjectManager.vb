@@ -465,29 +465,29 @@ Partial Friend Module ObjectManager
             GameWorld.Objects(index).Mesh.ShowBoundingBox(True)
             ' The class combo's item positions must equal the E_ObjectClass values, including the
             ' jump from 8 to 10. UpdateTypeSel is given the class before cmbType's index is set.
-            My.Forms.fmain.PortComboBox.SelectedIndex = GameWorld.Objects(index).ObjectClass
+            My.Forms.fmain.objectFamilyCombo.SelectedIndex = GameWorld.Objects(index).ObjectClass
             My.Forms.fmain.UpdateTypeSel(GameWorld.Objects(index).ObjectClass)
             ' Model types start at 1 and the combo starts at 0; its rows follow the type values in
             ' order, and the building types jump from 8 to 13.
-            My.Forms.fmain.ServerComboBox.SelectedIndex = If(GameWorld.Objects(index).ObjectClass = E_ObjectClass.OT_Buildings, GetEnumEntries(Of E_BuildingTypes)().IndexOfKey(GameWorld.Objects(index).ModelType), GameWorld.Objects(index).ModelType - 1)
-            My.Forms.fmain.EncryptionComboBox.SelectedIndex = GameWorld.Objects(index).Owner
+            My.Forms.fmain.objectTypeCombo.SelectedIndex = If(GameWorld.Objects(index).ObjectClass = E_ObjectClass.OT_Buildings, GetEnumEntries(Of E_BuildingTypes)().IndexOfKey(GameWorld.Objects(index).ModelType), GameWorld.Objects(index).ModelType - 1)
+            My.Forms.fmain.objectPlayerOwnCombo.SelectedIndex = GameWorld.Objects(index).Owner
 
             ' 6 is E_GeneralTypes.Trigger, the type AddGeneralObject gives. Only these objects
             ' carry the occupant list and general parameters.
             If GameWorld.Objects(index).ObjectClass = E_ObjectClass.OT_General And GameWorld.Objects(index).ModelType = 6 Then
-                My.Forms.fmain.MessageListBox.Items.Clear()
+                My.Forms.fmain.stoneTriggersList.Items.Clear()
                 For slot = 0 To 9
                     ' Occupant value 0 marks an empty entry.
                     If GameWorld.Objects(index).Occupants(slot) <> 0 Then
-                        My.Forms.fmain.MessageListBox.Items.Add(GameWorld.Objects(index).Occupants(slot))
+                        My.Forms.fmain.stoneTriggersList.Items.Add(GameWorld.Objects(index).Occupants(slot))
                     End If
                 Next
-                My.Forms.fmain.PasswordTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamB)
-                My.Forms.fmain.HostTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamC)
+                My.Forms.fmain.numUnitsText.Text = CStr(GameWorld.Objects(index).GeneralParamB)
+                My.Forms.fmain.numTimesText.Text = CStr(GameWorld.Objects(index).GeneralParamC)
                 My.Forms.fmain.CellRadiusTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamD)
                 My.Forms.fmain.InactiveTimeTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamE)
-                My.Forms.fmain.UserTextBox.Text = CStr(GameWorld.Objects(index).GeneralParamA)
-                My.Forms.fmain.LanguageComboBox.SelectedIndex = GameWorld.Objects(index).GeneralKind
+                My.Forms.fmain.prayTimeText.Text = CStr(GameWorld.Objects(index).GeneralParamA)
+                My.Forms.fmain.stoneTypeCombo.SelectedIndex = GameWorld.Objects(index).GeneralKind
                 If GameWorld.Objects(index).GeneralFlagA Then
                     My.Forms.fmain.PlayerOwnedCheckBox.Checked = True
                 Else
@@ -731,7 +731,7 @@ Partial Friend Module ObjectManager
                 GameWorld.Objects(Selection.ObjectIndex).Occupants(k) = 0
                 ' The list's selected row must be the row for index; RemoveAt throws when
                 ' SelectedIndex is -1. Only the first matching entry is cleared.
-                My.Forms.fmain.MessageListBox.Items.RemoveAt(My.Forms.fmain.MessageListBox.SelectedIndex)
+                My.Forms.fmain.stoneTriggersList.Items.RemoveAt(My.Forms.fmain.stoneTriggersList.SelectedIndex)
                 Exit For
             End If
         Next

@@ -6,7 +6,7 @@ Partial Public Class fmain
     ''' WithEvents, any handler declared with a Handles clause on a field follows it when the field
     ''' is reassigned, and assigning Nothing detaches those handlers.
     ''' </summary>
-    Friend WithEvents LogoPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents renderPreview As System.Windows.Forms.PictureBox
     Friend WithEvents MainTabControl As System.Windows.Forms.TabControl
 
     Friend WithEvents FirstTabPage As System.Windows.Forms.TabPage
@@ -21,9 +21,9 @@ Partial Public Class fmain
     Friend WithEvents OpenMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FileSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents saveAsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitSeparator As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents exitMenuItem As System.Windows.Forms.ToolStripMenuItem
     ''' <summary>
     ''' Only an OK result from ShowDialog means the user chose a file, so check the result before
     ''' reading FileName.
@@ -31,13 +31,13 @@ Partial Public Class fmain
     Friend WithEvents OpenDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents UserLabel As System.Windows.Forms.Label
     Friend WithEvents PasswordLabel As System.Windows.Forms.Label
-    Friend WithEvents ServerComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents PortComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents RefreshButton As System.Windows.Forms.Button
+    Friend WithEvents objectTypeCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents objectFamilyCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents objectCreateButton As System.Windows.Forms.Button
     Friend WithEvents MessageCountLabel As System.Windows.Forms.Label
-    Friend WithEvents EncryptionComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents objectPlayerOwnCombo As System.Windows.Forms.ComboBox
     Friend WithEvents SaveDialog As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents OptionsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents newMenuItem As System.Windows.Forms.ToolStripMenuItem
     ''' <summary>
     ''' This tab control comes from the Dotnetrix library rather than Windows Forms, and its pages
     ''' below are the matching TabPageEX type.
@@ -46,17 +46,17 @@ Partial Public Class fmain
     Friend WithEvents HeaderTabPage As Dotnetrix.Controls.TabPageEX
     Friend WithEvents BodyTabPage As Dotnetrix.Controls.TabPageEX
     Friend WithEvents SizeLabel As System.Windows.Forms.Label
-    Friend WithEvents LanguageComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents stoneTypeCombo As System.Windows.Forms.ComboBox
     Friend WithEvents DateLabel As System.Windows.Forms.Label
     Friend WithEvents SubjectLabel As System.Windows.Forms.Label
-    Friend WithEvents UserTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents PasswordTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents prayTimeText As System.Windows.Forms.TextBox
+    Friend WithEvents numUnitsText As System.Windows.Forms.TextBox
     Friend WithEvents HostLabel As System.Windows.Forms.Label
-    Friend WithEvents HostTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents numTimesText As System.Windows.Forms.TextBox
     Friend WithEvents AuthGroupBox As System.Windows.Forms.GroupBox
-    Friend WithEvents BrowseButton As System.Windows.Forms.Button
-    Friend WithEvents SendButton As System.Windows.Forms.Button
-    Friend WithEvents MessageListBox As System.Windows.Forms.ListBox
+    Friend WithEvents deleteTriggerButton As System.Windows.Forms.Button
+    Friend WithEvents addTriggerButton As System.Windows.Forms.Button
+    Friend WithEvents stoneTriggersList As System.Windows.Forms.ListBox
     Friend WithEvents LogTabPage As System.Windows.Forms.TabPage
     Friend WithEvents FilterGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents DeleteButton As System.Windows.Forms.Button
@@ -67,13 +67,11 @@ Partial Public Class fmain
     ''' Radio buttons exclude each other only within the same parent container. The grouping comes
     ''' from the control they are added to, not from the order or naming of these fields.
     ''' </summary>
-    Friend WithEvents PlainRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents SslRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents TlsRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents StartTlsRadioButton As System.Windows.Forms.RadioButton
+    Friend WithEvents horizontalLineShapeRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents verticalLineShapeRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents crossShapeRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents squareShapeRadio As System.Windows.Forms.RadioButton
     Friend WithEvents ProxyGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents ProxyRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents DirectRadioButton As System.Windows.Forms.RadioButton
     Friend WithEvents AllRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents OtherRadioButton As System.Windows.Forms.RadioButton
 End Class

@@ -39,7 +39,7 @@ Partial Public Class fmain
 
     Private Sub FillObjectClassItems(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         For Each item As Object In [Enum].GetValues(GetType(ObjectManager.E_ObjectClass))
-            PortComboBox.Items.Add(item.ToString & StringResolver.DecodeString(1445696664) & item & StringResolver.DecodeString(1445692364))
+            objectFamilyCombo.Items.Add(item.ToString & StringResolver.DecodeString(1445696664) & item & StringResolver.DecodeString(1445692364))
         Next
         EngineContext.SetupFromClass()
     End Sub
@@ -61,49 +61,49 @@ Partial Public Class fmain
         End If
     End Sub
 
-    Private Sub HandleTypeSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PortComboBox.SelectedIndexChanged
-        UpdateTypeSel(PortComboBox.SelectedIndex)
+    Private Sub HandleTypeSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectFamilyCombo.SelectedIndexChanged
+        UpdateTypeSel(objectFamilyCombo.SelectedIndex)
     End Sub
 
     Public Sub UpdateTypeSel(ByVal iSel As Integer)
         ' Cleared first so switching class never mixes two type lists.
-        ServerComboBox.Items.Clear()
+        objectTypeCombo.Items.Clear()
 
-        ' The case numbers are positions in PortComboBox. FillObjectClassItems fills it in the
+        ' The case numbers are positions in objectFamilyCombo. FillObjectClassItems fills it in the
         ' order GetValues returns, which is sorted by value. Any other index, including -1 when
         ' nothing is selected, leaves the list empty.
         Select Case iSel
             Case 5
                 For Each item As Object In [Enum].GetValues(GetType(ObjectManager.E_SceneryTypes))
-                    Me.ServerComboBox.Items.Add(item.ToString & StringResolver.DecodeString(1445696664) & item & StringResolver.DecodeString(1445692364))
+                    Me.objectTypeCombo.Items.Add(item.ToString & StringResolver.DecodeString(1445696664) & item & StringResolver.DecodeString(1445692364))
                 Next
             Case 2
                 For Each item As Object In [Enum].GetValues(GetType(ObjectManager.E_BuildingTypes))
-                    Me.ServerComboBox.Items.Add(item.ToString & StringResolver.DecodeString(1445696664) & item & StringResolver.DecodeString(1445692364))
+                    Me.objectTypeCombo.Items.Add(item.ToString & StringResolver.DecodeString(1445696664) & item & StringResolver.DecodeString(1445692364))
                 Next
             Case 1
                 For Each item As Object In [Enum].GetValues(GetType(ObjectManager.E_FollowerTypes))
-                    Me.ServerComboBox.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
+                    Me.objectTypeCombo.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
                 Next
             Case 7
                 For Each item As Object In [Enum].GetValues(GetType(ObjectManager.E_EffectTypes))
-                    Me.ServerComboBox.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
+                    Me.objectTypeCombo.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
                 Next
             Case 8
                 For Each item As Object In [Enum].GetValues(GetType(ObjectManager.E_ShotTypes))
-                    Me.ServerComboBox.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
+                    Me.objectTypeCombo.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
                 Next
             Case 6
                 For Each item As Object In [Enum].GetValues(GetType(ObjectManager.E_GeneralTypes))
-                    Me.ServerComboBox.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
+                    Me.objectTypeCombo.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
                 Next
             Case 10
                 For Each item As Object In [Enum].GetValues(GetType(ObjectManager.E_InternalTypes))
-                    Me.ServerComboBox.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
+                    Me.objectTypeCombo.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
                 Next
             Case 4
                 For Each item As Object In [Enum].GetValues(GetType(ObjectManager.E_VehicleTypes))
-                    Me.ServerComboBox.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
+                    Me.objectTypeCombo.Items.Add(item.ToString & StringResolver.DecodeString(1445692372) & item & StringResolver.DecodeString(1445692364))
                 Next
         End Select
         ' Stored even when no case matched, so it can be -1 or an index with no type list.
@@ -111,15 +111,15 @@ Partial Public Class fmain
     End Sub
 
 
-    Private Sub HandleLimitChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ServerComboBox.SelectedIndexChanged
-        ObjectManager.PendingCountB = CInt(ListItemHelper.GetSelectedId(ServerComboBox))
+    Private Sub HandleLimitChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectTypeCombo.SelectedIndexChanged
+        ObjectManager.PendingCountB = CInt(ListItemHelper.GetSelectedId(objectTypeCombo))
     End Sub
 
-    Private Sub HandleEnableUpdates(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
+    Private Sub HandleEnableUpdates(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectCreateButton.Click
         InputHandler.IsBuildingPending = True
     End Sub
 
-    Private Sub BrowseLoadFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click, ExitMenuItem.Click
+    Private Sub BrowseLoadFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click, saveAsMenuItem.Click
 
         If SaveDialog.ShowDialog() = DialogResult.OK Then
             Call GameWorld.SaveMapData(SaveDialog.FileName)
@@ -128,7 +128,7 @@ Partial Public Class fmain
 
     End Sub
 
-    Private Sub ResetTerrain(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsMenuItem.Click
+    Private Sub ResetTerrain(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles newMenuItem.Click
         ObjectManager.ClearAllObjects()
         GameWorld.Objects = Nothing
         ' Leaves exactly one slot, index 0, so BlockData is never empty. Marking it destroyed
@@ -153,7 +153,7 @@ Partial Public Class fmain
     ''' End stops the process at once. FormClosed does not fire, so the pause in HandleFormClosed
     ''' does not run.
     ''' </summary>
-    Private Sub HandleExitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpMenuItem.Click
+    Private Sub HandleExitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitMenuItem.Click
         End
     End Sub
 
@@ -174,11 +174,11 @@ Partial Public Class fmain
         EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Point)
     End Sub
 
-    Private Sub ApplyAdMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OtherRadioButton.Click
+    Private Sub ApplyAdMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brushSizeSmallRadio.Click
         EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Small)
     End Sub
 
-    Private Sub ApplyAdMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DirectRadioButton.Click
+    Private Sub ApplyAdMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brushSizeMedRadio.Click
         EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Medium)
     End Sub
 
@@ -202,19 +202,19 @@ Partial Public Class fmain
         EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Hard)
     End Sub
 
-    Private Sub ApplyAfMode0Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartTlsRadioButton.Click
+    Private Sub ApplyAfMode0Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles squareShapeRadio.Click
         EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.Square)
     End Sub
 
-    Private Sub ApplyAfMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TlsRadioButton.Click
+    Private Sub ApplyAfMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles crossShapeRadio.Click
         EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.Cross)
     End Sub
 
-    Private Sub ApplyAfMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SslRadioButton.Click
+    Private Sub ApplyAfMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles verticalLineShapeRadio.Click
         EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.VerticalLine)
     End Sub
 
-    Private Sub ApplyAfMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlainRadioButton.Click
+    Private Sub ApplyAfMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles horizontalLineShapeRadio.Click
         EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.HorizontalLine)
     End Sub
 
@@ -363,7 +363,7 @@ Partial Public Class fmain
         EngineContext.SharedState.RenderWithSelection(0, 0, 0, 0)
     End Sub
 
-    Private Sub FlagGeneralObjectSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendButton.Click
+    Private Sub FlagGeneralObjectSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles addTriggerButton.Click
         ' AndAlso order matters. The -1 check must come first so BlockData is never indexed with
         ' -1, and destroyed entries are skipped before their class and type are read.
         If ObjectManager.Selection.ObjectIndex <> -1 AndAlso Not GameWorld.Objects(ObjectManager.Selection.ObjectIndex).IsFree AndAlso (GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ObjectClass = ObjectManager.E_ObjectClass.OT_General And GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ModelType = 6) Then
@@ -371,14 +371,14 @@ Partial Public Class fmain
         End If
     End Sub
 
-    Private Sub ConfirmDeleteObject(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
+    Private Sub ConfirmDeleteObject(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles deleteTriggerButton.Click
         ' The user confirms before the selection is checked. Answering Yes with nothing selected
         ' does nothing.
         If MsgBox(StringResolver.DecodeString(1445696283), vbYesNo, StringResolver.DecodeString(1445696306)) = vbYes Then
-            If MessageListBox.SelectedIndex <> -1 Then
+            If stoneTriggersList.SelectedIndex <> -1 Then
                 ' The list item's text is parsed as the occupant number. CInt throws if it is not
                 ' numeric.
-                ObjectManager.RemoveOccupant(CInt(MessageListBox.SelectedItem.ToString))
+                ObjectManager.RemoveOccupant(CInt(stoneTriggersList.SelectedItem.ToString))
             End If
         End If
     End Sub
@@ -391,7 +391,7 @@ Partial Public Class fmain
         Return PictureBox3
     End Function
 
-    Private Sub TrackViewMouse(ByVal sender As Object, ByVal e As MouseEventArgs) Handles LogoPictureBox.MouseMove
+    Private Sub TrackViewMouse(ByVal sender As Object, ByVal e As MouseEventArgs) Handles renderPreview.MouseMove
         InputHandler.MouseX = e.X
         InputHandler.MouseY = e.Y
     End Sub
@@ -399,13 +399,13 @@ Partial Public Class fmain
     ''' <summary>
     ''' A press that places, picks or selects an object does not sculpt.
     ''' </summary>
-    Private Sub PressViewMouse(ByVal sender As Object, ByVal e As MouseEventArgs) Handles LogoPictureBox.MouseDown
+    Private Sub PressViewMouse(ByVal sender As Object, ByVal e As MouseEventArgs) Handles renderPreview.MouseDown
         InputHandler.MouseX = e.X
         InputHandler.MouseY = e.Y
         If Not InputHandler.Click(e.Button) Then InputHandler.ButtonsHeld = e.Button
     End Sub
 
-    Private Sub ReleaseViewMouse(ByVal sender As Object, ByVal e As MouseEventArgs) Handles LogoPictureBox.MouseUp
+    Private Sub ReleaseViewMouse(ByVal sender As Object, ByVal e As MouseEventArgs) Handles renderPreview.MouseUp
         InputHandler.ButtonsHeld = MouseButtons.None
     End Sub
 End Class

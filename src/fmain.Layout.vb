@@ -14,7 +14,7 @@ Partial Public Class fmain
         Me._components = New System.ComponentModel.Container()
         ' Every control is created before any property is set. This lets the later lines nest one
         ' control in another in any order.
-        Me.LogoPictureBox = New System.Windows.Forms.PictureBox()
+        Me.renderPreview = New System.Windows.Forms.PictureBox()
         Me.MainTabControl = New System.Windows.Forms.TabControl()
         Me.LogTabPage = New System.Windows.Forms.TabPage()
         Me.FilterGroupBox = New System.Windows.Forms.GroupBox()
@@ -22,15 +22,15 @@ Partial Public Class fmain
         Me.SaveButton = New System.Windows.Forms.Button()
         Me.StatusLabel = New System.Windows.Forms.Label()
         Me.OptionsGroupBox = New System.Windows.Forms.GroupBox()
-        Me.PlainRadioButton = New System.Windows.Forms.RadioButton()
-        Me.SslRadioButton = New System.Windows.Forms.RadioButton()
-        Me.TlsRadioButton = New System.Windows.Forms.RadioButton()
-        Me.StartTlsRadioButton = New System.Windows.Forms.RadioButton()
+        Me.horizontalLineShapeRadio = New System.Windows.Forms.RadioButton()
+        Me.verticalLineShapeRadio = New System.Windows.Forms.RadioButton()
+        Me.crossShapeRadio = New System.Windows.Forms.RadioButton()
+        Me.squareShapeRadio = New System.Windows.Forms.RadioButton()
         Me.ProxyGroupBox = New System.Windows.Forms.GroupBox()
         Me.ProxyRadioButton = New System.Windows.Forms.RadioButton()
-        Me.DirectRadioButton = New System.Windows.Forms.RadioButton()
+        Me.brushSizeMedRadio = New System.Windows.Forms.RadioButton()
         Me.AllRadioButton = New System.Windows.Forms.RadioButton()
-        Me.OtherRadioButton = New System.Windows.Forms.RadioButton()
+        Me.brushSizeSmallRadio = New System.Windows.Forms.RadioButton()
         Me.RadioButton1 = New System.Windows.Forms.RadioButton()
         Me.RadioButton2 = New System.Windows.Forms.RadioButton()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
@@ -61,10 +61,10 @@ Partial Public Class fmain
         Me.DeleteItemButton = New System.Windows.Forms.Button()
         Me.UserLabel = New System.Windows.Forms.Label()
         Me.MessageCountLabel = New System.Windows.Forms.Label()
-        Me.PortComboBox = New System.Windows.Forms.ComboBox()
-        Me.EncryptionComboBox = New System.Windows.Forms.ComboBox()
-        Me.ServerComboBox = New System.Windows.Forms.ComboBox()
-        Me.RefreshButton = New System.Windows.Forms.Button()
+        Me.objectFamilyCombo = New System.Windows.Forms.ComboBox()
+        Me.objectPlayerOwnCombo = New System.Windows.Forms.ComboBox()
+        Me.objectTypeCombo = New System.Windows.Forms.ComboBox()
+        Me.objectCreateButton = New System.Windows.Forms.Button()
         Me.PasswordLabel = New System.Windows.Forms.Label()
         Me.BodyTabPage = New Dotnetrix.Controls.TabPageEX()
         Me.SettingsGroupBox = New System.Windows.Forms.GroupBox()
@@ -81,15 +81,15 @@ Partial Public Class fmain
         Me.StartInactiveCheckBox = New System.Windows.Forms.CheckBox()
         Me.PlayerOwnedCheckBox = New System.Windows.Forms.CheckBox()
         Me.AuthGroupBox = New System.Windows.Forms.GroupBox()
-        Me.BrowseButton = New System.Windows.Forms.Button()
-        Me.SendButton = New System.Windows.Forms.Button()
-        Me.MessageListBox = New System.Windows.Forms.ListBox()
+        Me.deleteTriggerButton = New System.Windows.Forms.Button()
+        Me.addTriggerButton = New System.Windows.Forms.Button()
+        Me.stoneTriggersList = New System.Windows.Forms.ListBox()
         Me.HostLabel = New System.Windows.Forms.Label()
-        Me.HostTextBox = New System.Windows.Forms.TextBox()
-        Me.PasswordTextBox = New System.Windows.Forms.TextBox()
-        Me.UserTextBox = New System.Windows.Forms.TextBox()
+        Me.numTimesText = New System.Windows.Forms.TextBox()
+        Me.numUnitsText = New System.Windows.Forms.TextBox()
+        Me.prayTimeText = New System.Windows.Forms.TextBox()
         Me.SizeLabel = New System.Windows.Forms.Label()
-        Me.LanguageComboBox = New System.Windows.Forms.ComboBox()
+        Me.stoneTypeCombo = New System.Windows.Forms.ComboBox()
         Me.DateLabel = New System.Windows.Forms.Label()
         Me.SubjectLabel = New System.Windows.Forms.Label()
         Me.ThirdTabPage = New System.Windows.Forms.TabPage()
@@ -113,13 +113,13 @@ Partial Public Class fmain
         Me.OptionsTabPage = New System.Windows.Forms.TabPage()
         Me.MainMenuBar = New System.Windows.Forms.MenuStrip()
         Me.FileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.OptionsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.newMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpenMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.FileSeparator = New System.Windows.Forms.ToolStripSeparator()
         Me.SaveMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ExitMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.saveAsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExitSeparator = New System.Windows.Forms.ToolStripSeparator()
-        Me.HelpMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.exitMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.BlockEditorMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpRootMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -157,7 +157,7 @@ Partial Public Class fmain
         ' Every BeginInit and SuspendLayout opened here must be closed by its matching EndInit or
         ' ResumeLayout at the end of this method. A container left suspended never lays out its
         ' children, and a track bar left initializing keeps an unchecked Value.
-        CType(Me.LogoPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.renderPreview, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.MainTabControl.SuspendLayout()
         Me.LogTabPage.SuspendLayout()
         Me.FilterGroupBox.SuspendLayout()
@@ -195,25 +195,25 @@ Partial Public Class fmain
         ' layout before the form makes its single pass.
         Me.SuspendLayout()
         '
-        'LogoPictureBox
+        'renderPreview
         '
-        Me.LogoPictureBox.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.renderPreview.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         ' Anchored on all four sides, the view stretches with the form and keeps its margins. At
         ' the 1284 by 1001 client size these are 3 px left, 1284 - (3 + 1057) = 224 px right and
         ' 1001 - (29 + 967) = 5 px bottom.
-        Me.LogoPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.renderPreview.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         ' The top edge at 29 leaves room under the 24 px menu strip, which docks to the top of the
         ' form.
-        Me.LogoPictureBox.Location = New System.Drawing.Point(3, 29)
+        Me.renderPreview.Location = New System.Drawing.Point(3, 29)
         ' Name is the string used to find a control at run time, for example with Controls.Find,
         ' and it differs from the field name. A lookup by string must use "pb1", not
-        ' LogoPictureBox.
-        Me.LogoPictureBox.Name = "pb1"
-        Me.LogoPictureBox.Size = New System.Drawing.Size(1057, 967)
-        Me.LogoPictureBox.TabIndex = 0
-        Me.LogoPictureBox.TabStop = False
+        ' renderPreview.
+        Me.renderPreview.Name = "pb1"
+        Me.renderPreview.Size = New System.Drawing.Size(1057, 967)
+        Me.renderPreview.TabIndex = 0
+        Me.renderPreview.TabStop = False
         '
         'MainTabControl
         '
@@ -306,10 +306,10 @@ Partial Public Class fmain
         '
         'OptionsGroupBox
         '
-        Me.OptionsGroupBox.Controls.Add(Me.PlainRadioButton)
-        Me.OptionsGroupBox.Controls.Add(Me.SslRadioButton)
-        Me.OptionsGroupBox.Controls.Add(Me.TlsRadioButton)
-        Me.OptionsGroupBox.Controls.Add(Me.StartTlsRadioButton)
+        Me.OptionsGroupBox.Controls.Add(Me.horizontalLineShapeRadio)
+        Me.OptionsGroupBox.Controls.Add(Me.verticalLineShapeRadio)
+        Me.OptionsGroupBox.Controls.Add(Me.crossShapeRadio)
+        Me.OptionsGroupBox.Controls.Add(Me.squareShapeRadio)
         Me.OptionsGroupBox.Location = New System.Drawing.Point(15, 310)
         Me.OptionsGroupBox.Name = "GroupBox1"
         Me.OptionsGroupBox.Size = New System.Drawing.Size(187, 82)
@@ -317,57 +317,57 @@ Partial Public Class fmain
         Me.OptionsGroupBox.TabStop = False
         Me.OptionsGroupBox.Text = "Direction"
         '
-        'PlainRadioButton
+        'horizontalLineShapeRadio
         '
-        Me.PlainRadioButton.AutoSize = True
-        Me.PlainRadioButton.Location = New System.Drawing.Point(85, 42)
-        Me.PlainRadioButton.Name = "RadioButton7"
-        Me.PlainRadioButton.Size = New System.Drawing.Size(79, 17)
-        Me.PlainRadioButton.TabIndex = 8
-        Me.PlainRadioButton.Text = "RadioButton7"
-        Me.PlainRadioButton.UseVisualStyleBackColor = True
+        Me.horizontalLineShapeRadio.AutoSize = True
+        Me.horizontalLineShapeRadio.Location = New System.Drawing.Point(85, 42)
+        Me.horizontalLineShapeRadio.Name = "RadioButton7"
+        Me.horizontalLineShapeRadio.Size = New System.Drawing.Size(79, 17)
+        Me.horizontalLineShapeRadio.TabIndex = 8
+        Me.horizontalLineShapeRadio.Text = "RadioButton7"
+        Me.horizontalLineShapeRadio.UseVisualStyleBackColor = True
         '
-        'SslRadioButton
+        'verticalLineShapeRadio
         '
-        Me.SslRadioButton.AutoSize = True
-        Me.SslRadioButton.Location = New System.Drawing.Point(85, 19)
-        Me.SslRadioButton.Name = "RadioButton6"
-        Me.SslRadioButton.Size = New System.Drawing.Size(91, 17)
-        Me.SslRadioButton.TabIndex = 7
-        Me.SslRadioButton.Text = "RadioButton6"
-        Me.SslRadioButton.UseVisualStyleBackColor = True
+        Me.verticalLineShapeRadio.AutoSize = True
+        Me.verticalLineShapeRadio.Location = New System.Drawing.Point(85, 19)
+        Me.verticalLineShapeRadio.Name = "RadioButton6"
+        Me.verticalLineShapeRadio.Size = New System.Drawing.Size(91, 17)
+        Me.verticalLineShapeRadio.TabIndex = 7
+        Me.verticalLineShapeRadio.Text = "RadioButton6"
+        Me.verticalLineShapeRadio.UseVisualStyleBackColor = True
         '
-        'TlsRadioButton
+        'crossShapeRadio
         '
-        Me.TlsRadioButton.AutoSize = True
+        Me.crossShapeRadio.AutoSize = True
         ' Checked sets the starting choice of the Direction group. Radio buttons in one GroupBox
         ' clear each other, so only one in the group should be Checked here. TabStop True marks it
         ' as the button the Tab key reaches in this group.
-        Me.TlsRadioButton.Checked = True
-        Me.TlsRadioButton.Location = New System.Drawing.Point(17, 42)
-        Me.TlsRadioButton.Name = "RadioButton5"
-        Me.TlsRadioButton.Size = New System.Drawing.Size(51, 17)
-        Me.TlsRadioButton.TabIndex = 6
-        Me.TlsRadioButton.TabStop = True
-        Me.TlsRadioButton.Text = "Down"
-        Me.TlsRadioButton.UseVisualStyleBackColor = True
+        Me.crossShapeRadio.Checked = True
+        Me.crossShapeRadio.Location = New System.Drawing.Point(17, 42)
+        Me.crossShapeRadio.Name = "RadioButton5"
+        Me.crossShapeRadio.Size = New System.Drawing.Size(51, 17)
+        Me.crossShapeRadio.TabIndex = 6
+        Me.crossShapeRadio.TabStop = True
+        Me.crossShapeRadio.Text = "Down"
+        Me.crossShapeRadio.UseVisualStyleBackColor = True
         '
-        'StartTlsRadioButton
+        'squareShapeRadio
         '
-        Me.StartTlsRadioButton.AutoSize = True
-        Me.StartTlsRadioButton.Location = New System.Drawing.Point(17, 19)
-        Me.StartTlsRadioButton.Name = "RadioButton4"
-        Me.StartTlsRadioButton.Size = New System.Drawing.Size(59, 17)
-        Me.StartTlsRadioButton.TabIndex = 5
-        Me.StartTlsRadioButton.Text = "nothing"
-        Me.StartTlsRadioButton.UseVisualStyleBackColor = True
+        Me.squareShapeRadio.AutoSize = True
+        Me.squareShapeRadio.Location = New System.Drawing.Point(17, 19)
+        Me.squareShapeRadio.Name = "RadioButton4"
+        Me.squareShapeRadio.Size = New System.Drawing.Size(59, 17)
+        Me.squareShapeRadio.TabIndex = 5
+        Me.squareShapeRadio.Text = "nothing"
+        Me.squareShapeRadio.UseVisualStyleBackColor = True
         '
         'ProxyGroupBox
         '
         Me.ProxyGroupBox.Controls.Add(Me.ProxyRadioButton)
-        Me.ProxyGroupBox.Controls.Add(Me.DirectRadioButton)
+        Me.ProxyGroupBox.Controls.Add(Me.brushSizeMedRadio)
         Me.ProxyGroupBox.Controls.Add(Me.AllRadioButton)
-        Me.ProxyGroupBox.Controls.Add(Me.OtherRadioButton)
+        Me.ProxyGroupBox.Controls.Add(Me.brushSizeSmallRadio)
         Me.ProxyGroupBox.Controls.Add(Me.RadioButton1)
         Me.ProxyGroupBox.Controls.Add(Me.RadioButton2)
         Me.ProxyGroupBox.Location = New System.Drawing.Point(15, 26)
@@ -387,18 +387,18 @@ Partial Public Class fmain
         Me.ProxyRadioButton.Text = "Left"
         Me.ProxyRadioButton.UseVisualStyleBackColor = True
         '
-        'DirectRadioButton
+        'brushSizeMedRadio
         '
-        Me.DirectRadioButton.AutoSize = True
+        Me.brushSizeMedRadio.AutoSize = True
         ' "Before" is the starting choice of the Paste group. Its five siblings start cleared.
-        Me.DirectRadioButton.Checked = True
-        Me.DirectRadioButton.Location = New System.Drawing.Point(7, 63)
-        Me.DirectRadioButton.Name = "RadioButton23"
-        Me.DirectRadioButton.Size = New System.Drawing.Size(62, 17)
-        Me.DirectRadioButton.TabIndex = 10
-        Me.DirectRadioButton.TabStop = True
-        Me.DirectRadioButton.Text = "Before"
-        Me.DirectRadioButton.UseVisualStyleBackColor = True
+        Me.brushSizeMedRadio.Checked = True
+        Me.brushSizeMedRadio.Location = New System.Drawing.Point(7, 63)
+        Me.brushSizeMedRadio.Name = "RadioButton23"
+        Me.brushSizeMedRadio.Size = New System.Drawing.Size(62, 17)
+        Me.brushSizeMedRadio.TabIndex = 10
+        Me.brushSizeMedRadio.TabStop = True
+        Me.brushSizeMedRadio.Text = "Before"
+        Me.brushSizeMedRadio.UseVisualStyleBackColor = True
         '
         'AllRadioButton
         '
@@ -410,15 +410,15 @@ Partial Public Class fmain
         Me.AllRadioButton.Text = "RadioButton22"
         Me.AllRadioButton.UseVisualStyleBackColor = True
         '
-        'OtherRadioButton
+        'brushSizeSmallRadio
         '
-        Me.OtherRadioButton.AutoSize = True
-        Me.OtherRadioButton.Location = New System.Drawing.Point(6, 40)
-        Me.OtherRadioButton.Name = "RadioButton21"
-        Me.OtherRadioButton.Size = New System.Drawing.Size(50, 17)
-        Me.OtherRadioButton.TabIndex = 9
-        Me.OtherRadioButton.Text = "After"
-        Me.OtherRadioButton.UseVisualStyleBackColor = True
+        Me.brushSizeSmallRadio.AutoSize = True
+        Me.brushSizeSmallRadio.Location = New System.Drawing.Point(6, 40)
+        Me.brushSizeSmallRadio.Name = "RadioButton21"
+        Me.brushSizeSmallRadio.Size = New System.Drawing.Size(50, 17)
+        Me.brushSizeSmallRadio.TabIndex = 9
+        Me.brushSizeSmallRadio.Text = "After"
+        Me.brushSizeSmallRadio.UseVisualStyleBackColor = True
         '
         'RadioButton1
         '
@@ -664,10 +664,10 @@ Partial Public Class fmain
         Me.HeaderTabPage.Controls.Add(Me.DeleteItemButton)
         Me.HeaderTabPage.Controls.Add(Me.UserLabel)
         Me.HeaderTabPage.Controls.Add(Me.MessageCountLabel)
-        Me.HeaderTabPage.Controls.Add(Me.PortComboBox)
-        Me.HeaderTabPage.Controls.Add(Me.EncryptionComboBox)
-        Me.HeaderTabPage.Controls.Add(Me.ServerComboBox)
-        Me.HeaderTabPage.Controls.Add(Me.RefreshButton)
+        Me.HeaderTabPage.Controls.Add(Me.objectFamilyCombo)
+        Me.HeaderTabPage.Controls.Add(Me.objectPlayerOwnCombo)
+        Me.HeaderTabPage.Controls.Add(Me.objectTypeCombo)
+        Me.HeaderTabPage.Controls.Add(Me.objectCreateButton)
         Me.HeaderTabPage.Controls.Add(Me.PasswordLabel)
         Me.HeaderTabPage.Location = New System.Drawing.Point(4, 25)
         Me.HeaderTabPage.Name = "TabPageEX5"
@@ -739,44 +739,44 @@ Partial Public Class fmain
         Me.MessageCountLabel.TabIndex = 8
         Me.MessageCountLabel.Text = "Team"
         '
-        'PortComboBox
+        'objectFamilyCombo
         '
-        Me.PortComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.PortComboBox.FormattingEnabled = True
-        Me.PortComboBox.Location = New System.Drawing.Point(36, 53)
-        Me.PortComboBox.Name = "cb_items2"
-        Me.PortComboBox.Size = New System.Drawing.Size(120, 21)
-        Me.PortComboBox.TabIndex = 0
+        Me.objectFamilyCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.objectFamilyCombo.FormattingEnabled = True
+        Me.objectFamilyCombo.Location = New System.Drawing.Point(36, 53)
+        Me.objectFamilyCombo.Name = "cb_items2"
+        Me.objectFamilyCombo.Size = New System.Drawing.Size(120, 21)
+        Me.objectFamilyCombo.TabIndex = 0
         '
-        'EncryptionComboBox
+        'objectPlayerOwnCombo
         '
-        Me.EncryptionComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.EncryptionComboBox.FormattingEnabled = True
+        Me.objectPlayerOwnCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.objectPlayerOwnCombo.FormattingEnabled = True
         ' List order fixes the indexes: Random 0, Red 1, Green 2, Blue 3. Nothing is preselected,
         ' so SelectedIndex is -1 until a choice is made.
-        Me.EncryptionComboBox.Items.AddRange(New Object() {"Random", "Red", "Green", "Blue"})
-        Me.EncryptionComboBox.Location = New System.Drawing.Point(36, 140)
-        Me.EncryptionComboBox.Name = "cb_teampp"
-        Me.EncryptionComboBox.Size = New System.Drawing.Size(120, 21)
-        Me.EncryptionComboBox.TabIndex = 7
+        Me.objectPlayerOwnCombo.Items.AddRange(New Object() {"Random", "Red", "Green", "Blue"})
+        Me.objectPlayerOwnCombo.Location = New System.Drawing.Point(36, 140)
+        Me.objectPlayerOwnCombo.Name = "cb_teampp"
+        Me.objectPlayerOwnCombo.Size = New System.Drawing.Size(120, 21)
+        Me.objectPlayerOwnCombo.TabIndex = 7
         '
-        'ServerComboBox
+        'objectTypeCombo
         '
-        Me.ServerComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ServerComboBox.FormattingEnabled = True
-        Me.ServerComboBox.Location = New System.Drawing.Point(36, 95)
-        Me.ServerComboBox.Name = "cb_items1"
-        Me.ServerComboBox.Size = New System.Drawing.Size(120, 21)
-        Me.ServerComboBox.TabIndex = 1
+        Me.objectTypeCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.objectTypeCombo.FormattingEnabled = True
+        Me.objectTypeCombo.Location = New System.Drawing.Point(36, 95)
+        Me.objectTypeCombo.Name = "cb_items1"
+        Me.objectTypeCombo.Size = New System.Drawing.Size(120, 21)
+        Me.objectTypeCombo.TabIndex = 1
         '
-        'RefreshButton
+        'objectCreateButton
         '
-        Me.RefreshButton.Location = New System.Drawing.Point(9, 199)
-        Me.RefreshButton.Name = "btnSelSpawn"
-        Me.RefreshButton.Size = New System.Drawing.Size(66, 22)
-        Me.RefreshButton.TabIndex = 6
-        Me.RefreshButton.Text = "Spawn"
-        Me.RefreshButton.UseVisualStyleBackColor = True
+        Me.objectCreateButton.Location = New System.Drawing.Point(9, 199)
+        Me.objectCreateButton.Name = "btnSelSpawn"
+        Me.objectCreateButton.Size = New System.Drawing.Size(66, 22)
+        Me.objectCreateButton.TabIndex = 6
+        Me.objectCreateButton.Text = "Spawn"
+        Me.objectCreateButton.UseVisualStyleBackColor = True
         '
         'PasswordLabel
         '
@@ -798,11 +798,11 @@ Partial Public Class fmain
         Me.BodyTabPage.Controls.Add(Me.PlayerOwnedCheckBox)
         Me.BodyTabPage.Controls.Add(Me.AuthGroupBox)
         Me.BodyTabPage.Controls.Add(Me.HostLabel)
-        Me.BodyTabPage.Controls.Add(Me.HostTextBox)
-        Me.BodyTabPage.Controls.Add(Me.PasswordTextBox)
-        Me.BodyTabPage.Controls.Add(Me.UserTextBox)
+        Me.BodyTabPage.Controls.Add(Me.numTimesText)
+        Me.BodyTabPage.Controls.Add(Me.numUnitsText)
+        Me.BodyTabPage.Controls.Add(Me.prayTimeText)
         Me.BodyTabPage.Controls.Add(Me.SizeLabel)
-        Me.BodyTabPage.Controls.Add(Me.LanguageComboBox)
+        Me.BodyTabPage.Controls.Add(Me.stoneTypeCombo)
         Me.BodyTabPage.Controls.Add(Me.DateLabel)
         Me.BodyTabPage.Controls.Add(Me.SubjectLabel)
         Me.BodyTabPage.Location = New System.Drawing.Point(4, 25)
@@ -933,9 +933,9 @@ Partial Public Class fmain
         '
         'AuthGroupBox
         '
-        Me.AuthGroupBox.Controls.Add(Me.BrowseButton)
-        Me.AuthGroupBox.Controls.Add(Me.SendButton)
-        Me.AuthGroupBox.Controls.Add(Me.MessageListBox)
+        Me.AuthGroupBox.Controls.Add(Me.deleteTriggerButton)
+        Me.AuthGroupBox.Controls.Add(Me.addTriggerButton)
+        Me.AuthGroupBox.Controls.Add(Me.stoneTriggersList)
         Me.AuthGroupBox.Location = New System.Drawing.Point(3, 198)
         Me.AuthGroupBox.Name = StringResolver.DecodeString(1445694334)
         Me.AuthGroupBox.Size = New System.Drawing.Size(184, 214)
@@ -943,31 +943,31 @@ Partial Public Class fmain
         Me.AuthGroupBox.TabStop = False
         Me.AuthGroupBox.Text = StringResolver.DecodeString(1445694318)
         '
-        'BrowseButton
+        'deleteTriggerButton
         '
-        Me.BrowseButton.Location = New System.Drawing.Point(107, 179)
-        Me.BrowseButton.Name = StringResolver.DecodeString(1445694235)
-        Me.BrowseButton.Size = New System.Drawing.Size(64, 21)
-        Me.BrowseButton.TabIndex = 2
-        Me.BrowseButton.Text = "Add Item"
-        Me.BrowseButton.UseVisualStyleBackColor = True
+        Me.deleteTriggerButton.Location = New System.Drawing.Point(107, 179)
+        Me.deleteTriggerButton.Name = StringResolver.DecodeString(1445694235)
+        Me.deleteTriggerButton.Size = New System.Drawing.Size(64, 21)
+        Me.deleteTriggerButton.TabIndex = 2
+        Me.deleteTriggerButton.Text = "Add Item"
+        Me.deleteTriggerButton.UseVisualStyleBackColor = True
         '
-        'SendButton
+        'addTriggerButton
         '
-        Me.SendButton.Location = New System.Drawing.Point(9, 179)
-        Me.SendButton.Name = StringResolver.DecodeString(1445694269)
-        Me.SendButton.Size = New System.Drawing.Size(64, 21)
-        Me.SendButton.TabIndex = 1
-        Me.SendButton.Text = StringResolver.DecodeString(1445694249)
-        Me.SendButton.UseVisualStyleBackColor = True
+        Me.addTriggerButton.Location = New System.Drawing.Point(9, 179)
+        Me.addTriggerButton.Name = StringResolver.DecodeString(1445694269)
+        Me.addTriggerButton.Size = New System.Drawing.Size(64, 21)
+        Me.addTriggerButton.TabIndex = 1
+        Me.addTriggerButton.Text = StringResolver.DecodeString(1445694249)
+        Me.addTriggerButton.UseVisualStyleBackColor = True
         '
-        'MessageListBox
+        'stoneTriggersList
         '
-        Me.MessageListBox.FormattingEnabled = True
-        Me.MessageListBox.Location = New System.Drawing.Point(6, 26)
-        Me.MessageListBox.Name = StringResolver.DecodeString(1445694243)
-        Me.MessageListBox.Size = New System.Drawing.Size(172, 147)
-        Me.MessageListBox.TabIndex = 0
+        Me.stoneTriggersList.FormattingEnabled = True
+        Me.stoneTriggersList.Location = New System.Drawing.Point(6, 26)
+        Me.stoneTriggersList.Name = StringResolver.DecodeString(1445694243)
+        Me.stoneTriggersList.Size = New System.Drawing.Size(172, 147)
+        Me.stoneTriggersList.TabIndex = 0
         '
         'HostLabel
         '
@@ -978,26 +978,26 @@ Partial Public Class fmain
         Me.HostLabel.TabIndex = 20
         Me.HostLabel.Text = StringResolver.DecodeString(1445694463)
         '
-        'HostTextBox
+        'numTimesText
         '
-        Me.HostTextBox.Location = New System.Drawing.Point(8, 120)
-        Me.HostTextBox.Name = StringResolver.DecodeString(1445694440)
-        Me.HostTextBox.Size = New System.Drawing.Size(60, 20)
-        Me.HostTextBox.TabIndex = 19
+        Me.numTimesText.Location = New System.Drawing.Point(8, 120)
+        Me.numTimesText.Name = StringResolver.DecodeString(1445694440)
+        Me.numTimesText.Size = New System.Drawing.Size(60, 20)
+        Me.numTimesText.TabIndex = 19
         '
-        'PasswordTextBox
+        'numUnitsText
         '
-        Me.PasswordTextBox.Location = New System.Drawing.Point(8, 163)
-        Me.PasswordTextBox.Name = StringResolver.DecodeString(1445694363)
-        Me.PasswordTextBox.Size = New System.Drawing.Size(63, 20)
-        Me.PasswordTextBox.TabIndex = 18
+        Me.numUnitsText.Location = New System.Drawing.Point(8, 163)
+        Me.numUnitsText.Name = StringResolver.DecodeString(1445694363)
+        Me.numUnitsText.Size = New System.Drawing.Size(63, 20)
+        Me.numUnitsText.TabIndex = 18
         '
-        'UserTextBox
+        'prayTimeText
         '
-        Me.UserTextBox.Location = New System.Drawing.Point(9, 81)
-        Me.UserTextBox.Name = StringResolver.DecodeString(1445694342)
-        Me.UserTextBox.Size = New System.Drawing.Size(59, 20)
-        Me.UserTextBox.TabIndex = 17
+        Me.prayTimeText.Location = New System.Drawing.Point(9, 81)
+        Me.prayTimeText.Name = StringResolver.DecodeString(1445694342)
+        Me.prayTimeText.Size = New System.Drawing.Size(59, 20)
+        Me.prayTimeText.TabIndex = 17
         '
         'SizeLabel
         '
@@ -1008,14 +1008,14 @@ Partial Public Class fmain
         Me.SizeLabel.TabIndex = 16
         Me.SizeLabel.Text = "animation type"
         '
-        'LanguageComboBox
+        'stoneTypeCombo
         '
-        Me.LanguageComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.LanguageComboBox.Items.AddRange(New Object() {StringResolver.DecodeString(1445694035), StringResolver.DecodeString(1445694079), StringResolver.DecodeString(1445694063), StringResolver.DecodeString(1445693974), StringResolver.DecodeString(1445694009), StringResolver.DecodeString(1445693995)})
-        Me.LanguageComboBox.Location = New System.Drawing.Point(8, 24)
-        Me.LanguageComboBox.Name = StringResolver.DecodeString(1445694160)
-        Me.LanguageComboBox.Size = New System.Drawing.Size(120, 21)
-        Me.LanguageComboBox.TabIndex = 10
+        Me.stoneTypeCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.stoneTypeCombo.Items.AddRange(New Object() {StringResolver.DecodeString(1445694035), StringResolver.DecodeString(1445694079), StringResolver.DecodeString(1445694063), StringResolver.DecodeString(1445693974), StringResolver.DecodeString(1445694009), StringResolver.DecodeString(1445693995)})
+        Me.stoneTypeCombo.Location = New System.Drawing.Point(8, 24)
+        Me.stoneTypeCombo.Name = StringResolver.DecodeString(1445694160)
+        Me.stoneTypeCombo.Size = New System.Drawing.Size(120, 21)
+        Me.stoneTypeCombo.TabIndex = 10
         '
         'DateLabel
         '
@@ -1250,16 +1250,16 @@ Partial Public Class fmain
         '
         'FileMenuItem
         '
-        Me.FileMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OptionsMenuItem, Me.OpenMenuItem, Me.FileSeparator, Me.SaveMenuItem, Me.ExitMenuItem, Me.ExitSeparator, Me.HelpMenuItem})
+        Me.FileMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.newMenuItem, Me.OpenMenuItem, Me.FileSeparator, Me.SaveMenuItem, Me.saveAsMenuItem, Me.ExitSeparator, Me.exitMenuItem})
         Me.FileMenuItem.Name = StringResolver.DecodeString(1445697378)
         Me.FileMenuItem.Size = New System.Drawing.Size(35, 20)
         Me.FileMenuItem.Text = StringResolver.DecodeString(1445697286)
         '
-        'OptionsMenuItem
+        'newMenuItem
         '
-        Me.OptionsMenuItem.Name = StringResolver.DecodeString(1445697337)
-        Me.OptionsMenuItem.Size = New System.Drawing.Size(113, 22)
-        Me.OptionsMenuItem.Text = StringResolver.DecodeString(1445697500)
+        Me.newMenuItem.Name = StringResolver.DecodeString(1445697337)
+        Me.newMenuItem.Size = New System.Drawing.Size(113, 22)
+        Me.newMenuItem.Text = StringResolver.DecodeString(1445697500)
         '
         'OpenMenuItem
         '
@@ -1278,22 +1278,22 @@ Partial Public Class fmain
         Me.SaveMenuItem.Size = New System.Drawing.Size(113, 22)
         Me.SaveMenuItem.Text = StringResolver.DecodeString(1445697466)
         '
-        'ExitMenuItem
+        'saveAsMenuItem
         '
-        Me.ExitMenuItem.Name = StringResolver.DecodeString(1445697453)
-        Me.ExitMenuItem.Size = New System.Drawing.Size(113, 22)
-        Me.ExitMenuItem.Text = StringResolver.DecodeString(1445697107)
+        Me.saveAsMenuItem.Name = StringResolver.DecodeString(1445697453)
+        Me.saveAsMenuItem.Size = New System.Drawing.Size(113, 22)
+        Me.saveAsMenuItem.Text = StringResolver.DecodeString(1445697107)
         '
         'ExitSeparator
         '
         Me.ExitSeparator.Name = StringResolver.DecodeString(1445697089)
         Me.ExitSeparator.Size = New System.Drawing.Size(110, 6)
         '
-        'HelpMenuItem
+        'exitMenuItem
         '
-        Me.HelpMenuItem.Name = StringResolver.DecodeString(1445697130)
-        Me.HelpMenuItem.Size = New System.Drawing.Size(113, 22)
-        Me.HelpMenuItem.Text = StringResolver.DecodeString(1445697038)
+        Me.exitMenuItem.Name = StringResolver.DecodeString(1445697130)
+        Me.exitMenuItem.Size = New System.Drawing.Size(113, 22)
+        Me.exitMenuItem.Text = StringResolver.DecodeString(1445697038)
         '
         'ToolsMenuItem
         '
@@ -1600,7 +1600,7 @@ Partial Public Class fmain
         ' overlap, PictureBox1 is drawn above the view.
         Me.Controls.Add(Me.PictureBox1)
         Me.Controls.Add(Me.MainMenuBar)
-        Me.Controls.Add(Me.LogoPictureBox)
+        Me.Controls.Add(Me.renderPreview)
         Me.Controls.Add(Me.MainTabControl)
         ' This marks the strip as the form's main menu, which takes Alt-key menu activation and
         ' any MDI menu merging.
@@ -1610,7 +1610,7 @@ Partial Public Class fmain
         ' The form opens maximized, so the anchored controls are resized away from the 1284 by
         ' 1001 layout at once rather than shown at that size.
         Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
-        CType(Me.LogoPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.renderPreview, System.ComponentModel.ISupportInitialize).EndInit()
         Me.MainTabControl.ResumeLayout(False)
         Me.LogTabPage.ResumeLayout(False)
         ' AutoSize labels, check boxes and radio buttons get their real size only when a layout

@@ -10,7 +10,6 @@ Partial Public Class fmain
     ''' Assigning a new instance to a WithEvents field detaches its Handles handlers from the old
     ''' control and attaches them to the new one.
     ''' </summary>
-    Friend WithEvents _renderPreview As System.Windows.Forms.PictureBox
     Friend WithEvents _landTabs As System.Windows.Forms.TabControl
     Friend WithEvents _textureTab As System.Windows.Forms.TabPage
     Friend WithEvents _textureGroup As System.Windows.Forms.GroupBox
@@ -22,17 +21,11 @@ Partial Public Class fmain
     Friend WithEvents _tabPage3 As System.Windows.Forms.TabPage
     Friend WithEvents _mainMenu As System.Windows.Forms.MenuStrip
     Friend WithEvents _fileSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents _saveAsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _fileSeparator2 As System.Windows.Forms.ToolStripSeparator
     ''' <summary>
     ''' The open and save dialogs are held as fields, so the same instances are reused. Whatever
     ''' folder or file name is left in one from a previous use stays there until code resets it.
     ''' </summary>
-    Friend WithEvents _objectTypeCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents _objectFamilyCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents _objectCreateButton As System.Windows.Forms.Button
-    Friend WithEvents _objectPlayerOwnCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents _newMenuItem As System.Windows.Forms.ToolStripMenuItem
     ''' <summary>
     ''' This tab control comes from Dotnetrix rather than System.Windows.Forms. Its pages are
     ''' TabPageEX and must not be mixed with the standard TabPage fields used by the other tab
@@ -42,16 +35,9 @@ Partial Public Class fmain
     Friend WithEvents _tabPageEx1 As Dotnetrix.Controls.TabPageEX
     Friend WithEvents _tabPageEx2 As Dotnetrix.Controls.TabPageEX
     Friend WithEvents _label9 As System.Windows.Forms.Label
-    Friend WithEvents _stoneTypeCombo As System.Windows.Forms.ComboBox
     Friend WithEvents _label10 As System.Windows.Forms.Label
     Friend WithEvents _label11 As System.Windows.Forms.Label
-    Friend WithEvents _prayTimeText As System.Windows.Forms.TextBox
-    Friend WithEvents _numUnitsText As System.Windows.Forms.TextBox
-    Friend WithEvents _numTimesText As System.Windows.Forms.TextBox
     Friend WithEvents _stoneTriggersGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _deleteTriggerButton As System.Windows.Forms.Button
-    Friend WithEvents _addTriggerButton As System.Windows.Forms.Button
-    Friend WithEvents _stoneTriggersList As System.Windows.Forms.ListBox
     Friend WithEvents _landscapeTab As System.Windows.Forms.TabPage
     Friend WithEvents _landscapeGroup6 As System.Windows.Forms.GroupBox
     Friend WithEvents _label16 As System.Windows.Forms.Label

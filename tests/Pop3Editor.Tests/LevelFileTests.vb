@@ -34,7 +34,7 @@ Public Class LevelFileTests
         Dim path As String = IO.Path.GetTempFileName()
         Dim again As String = IO.Path.GetTempFileName()
         Ui(Sub()
-               form.OptionsMenuItem.PerformClick()
+               form.newMenuItem.PerformClick()
                GameWorld.HeightDifference(3, 120, 42)
                GameWorld.HeightDifference(127, 0, -7)
                GameWorld.HeightDifference(64, 64, 300)
@@ -53,7 +53,7 @@ Public Class LevelFileTests
         Dim saved() As String = Ui(Function() Level())
 
         Ui(Sub()
-               form.OptionsMenuItem.PerformClick()
+               form.newMenuItem.PerformClick()
                ' A row selected before Open, on the General tab: the file's objects take the level's place.
                Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Scenery, .ModelType = 2}, 1, 1)
                form.MainTabControl.SelectedTab = form.SecondTabPage
@@ -69,7 +69,7 @@ Public Class LevelFileTests
                ' Scenery, follower and building are listed; the others have no row.
                Assert.Equal(3, form.ListBox1.Items.Count)
                GameWorld.SaveMapData(again)
-               form.OptionsMenuItem.PerformClick()
+               form.newMenuItem.PerformClick()
            End Sub)
         Dim data() As Byte = IO.File.ReadAllBytes(path)
         Assert.Equal(data, IO.File.ReadAllBytes(again))
@@ -99,7 +99,7 @@ Public Class LevelFileTests
                form.MainTabControl.SelectedTab = form.SecondTabPage
                form.DetailTabControl.SelectedTab = form.HeaderTabPage
                form.ListBox1.SelectedIndex = 1
-               form.OptionsMenuItem.PerformClick()
+               form.newMenuItem.PerformClick()
                Assert.Empty(form.ListBox1.Items)
                Assert.Equal(-1, ObjectManager.Selection.ObjectIndex)
                Assert.False(mesh.IsEnabled())
@@ -114,7 +114,7 @@ Public Class LevelFileTests
                form.ListBox1.SelectedIndex = 0
                form.DeleteItemButton.PerformClick()
                Assert.True(GameWorld.Objects(0).IsFree)
-               form.OptionsMenuItem.PerformClick()
+               form.newMenuItem.PerformClick()
            End Sub)
     End Sub
 
@@ -153,7 +153,7 @@ Public Class LevelFileTests
             IO.File.WriteAllBytes(path, data)
             Ui(Sub()
                    form.OpenDialog.InitialDirectory = folder
-                   form.OptionsMenuItem.PerformClick()
+                   form.newMenuItem.PerformClick()
                    GameWorld.HeightDifference(7, 8, 20)
                    Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Scenery, .ModelType = 3}, 4, 4)
                End Sub)
@@ -168,7 +168,7 @@ Public Class LevelFileTests
                    Assert.False(GameWorld.Objects(0).IsFree)
                End Sub)
         Next
-        Ui(Sub() form.OptionsMenuItem.PerformClick())
+        Ui(Sub() form.newMenuItem.PerformClick())
         IO.File.Delete(path)
         IO.Directory.Delete(folder)
     End Sub

@@ -33,22 +33,22 @@ Public Class ObjectTests
     Private Sub Spawn(ByVal classRow As Integer, ByVal typeRow As Integer, ByVal team As Integer, ByVal x As Integer, ByVal y As Integer)
         Dim form As fmain = Editor.Form
         Ui(Sub()
-               form.PortComboBox.SelectedIndex = classRow
-               form.ServerComboBox.SelectedIndex = typeRow
-               form.EncryptionComboBox.SelectedIndex = team
-               form.RefreshButton.PerformClick()
+               form.objectFamilyCombo.SelectedIndex = classRow
+               form.objectTypeCombo.SelectedIndex = typeRow
+               form.objectPlayerOwnCombo.SelectedIndex = team
+               form.objectCreateButton.PerformClick()
            End Sub)
         ClickView(x, y)
     End Sub
 
     Private Sub ClickView(ByVal x As Integer, ByVal y As Integer)
-        Mouse(Editor.Form.LogoPictureBox, "MouseDown", MouseButtons.Left, x, y)
-        Mouse(Editor.Form.LogoPictureBox, "MouseUp", MouseButtons.Left, x, y)
+        Mouse(Editor.Form.renderPreview, "MouseDown", MouseButtons.Left, x, y)
+        Mouse(Editor.Form.renderPreview, "MouseUp", MouseButtons.Left, x, y)
     End Sub
 
     ''' <summary>The land point (x, z) under (x, y) of the 3D view.</summary>
     Private Function LandAt(ByVal x As Integer, ByVal y As Integer) As PointF
-        Dim view As Size = Ui(Function() Editor.Form.LogoPictureBox.ClientSize)
+        Dim view As Size = Ui(Function() Editor.Form.renderPreview.ClientSize)
         Return New PointF(x * 4096.0F / view.Width, y * 4096.0F / view.Height)
     End Function
 
@@ -66,13 +66,13 @@ Public Class ObjectTests
     Public Sub ClassAndTypeCombosFillTheTypeListAndSetThePendingClassAndType()
         Dim form As fmain = Fresh()
         Ui(Sub()
-               form.PortComboBox.SelectedIndex = 2
+               form.objectFamilyCombo.SelectedIndex = 2
                Assert.Equal(2, ObjectManager.PendingCountA)
-               Assert.Equal([Enum].GetValues(GetType(ObjectManager.E_BuildingTypes)).Length, form.ServerComboBox.Items.Count)
-               form.ServerComboBox.SelectedIndex = 4
+               Assert.Equal([Enum].GetValues(GetType(ObjectManager.E_BuildingTypes)).Length, form.objectTypeCombo.Items.Count)
+               form.objectTypeCombo.SelectedIndex = 4
                Assert.Equal(CInt(ObjectManager.E_BuildingTypes.Temple), ObjectManager.PendingCountB)
-               form.PortComboBox.SelectedIndex = 3
-               Assert.Equal(0, form.ServerComboBox.Items.Count)
+               form.objectFamilyCombo.SelectedIndex = 3
+               Assert.Equal(0, form.objectTypeCombo.Items.Count)
            End Sub)
     End Sub
 
@@ -135,14 +135,14 @@ Public Class ObjectTests
                form.ListBox1.SelectedIndex = 0
                Assert.Equal(1, ObjectManager.Selection.ObjectIndex)
                Assert.True(Obj(1).IsSelected)
-               Assert.Equal(1, form.PortComboBox.SelectedIndex)
-               Assert.Equal(3, form.ServerComboBox.SelectedIndex)
-               Assert.Equal(2, form.EncryptionComboBox.SelectedIndex)
+               Assert.Equal(1, form.objectFamilyCombo.SelectedIndex)
+               Assert.Equal(3, form.objectTypeCombo.SelectedIndex)
+               Assert.Equal(2, form.objectPlayerOwnCombo.SelectedIndex)
                ' The building type rows follow the type values, which jump from 8 to 13.
                form.ListBox1.SelectedIndex = 1
-               Assert.Equal(8, form.ServerComboBox.SelectedIndex)
+               Assert.Equal(8, form.objectTypeCombo.SelectedIndex)
                form.ListBox1.SelectedIndex = 2
-               Assert.Equal(12, form.ServerComboBox.SelectedIndex)
+               Assert.Equal(12, form.objectTypeCombo.SelectedIndex)
                InputHandler.CurrentMode = InputHandler.InputMode.Objects
            End Sub)
         ClickView(300, 300)
@@ -151,11 +151,11 @@ Public Class ObjectTests
                Assert.Equal(0, ObjectManager.Selection.ObjectIndex)
                Assert.True(Obj(0).IsSelected)
                Assert.False(Obj(1).IsSelected)
-               Assert.Equal(6, form.PortComboBox.SelectedIndex)
-               Assert.Equal(5, form.ServerComboBox.SelectedIndex)
-               Assert.Equal(1, CInt(form.MessageListBox.Items(0)))
-               Assert.Equal(2, form.LanguageComboBox.SelectedIndex)
-               Assert.Equal("7", form.UserTextBox.Text)
+               Assert.Equal(6, form.objectFamilyCombo.SelectedIndex)
+               Assert.Equal(5, form.objectTypeCombo.SelectedIndex)
+               Assert.Equal(1, CInt(form.stoneTriggersList.Items(0)))
+               Assert.Equal(2, form.stoneTypeCombo.SelectedIndex)
+               Assert.Equal("7", form.prayTimeText.Text)
                Assert.Equal("900", form.InactiveTimeTextBox.Text)
                Assert.True(form.StartInactiveCheckBox.Checked)
            End Sub)
@@ -193,10 +193,10 @@ Public Class ObjectTests
                ' Only a selected trigger takes occupants.
                form.DetailTabControl.SelectedTab = form.BodyTabPage
                ObjectManager.Selection.ObjectIndex = 1
-               form.SendButton.PerformClick()
+               form.addTriggerButton.PerformClick()
                Assert.False(InputHandler.IsSelectingMesh)
                ObjectManager.Selection.ObjectIndex = 0
-               form.SendButton.PerformClick()
+               form.addTriggerButton.PerformClick()
                Assert.True(InputHandler.IsSelectingMesh)
            End Sub)
         Answered(Sub() ClickView(100, 100))
@@ -204,11 +204,11 @@ Public Class ObjectTests
                Assert.False(InputHandler.IsSelectingMesh)
                Assert.Contains(1, Obj(0).Occupants)
                Assert.Equal(Obj(0).GeneralId, Obj(1).ParentId)
-               Assert.Equal(1, form.MessageListBox.Items.Count)
-               form.MessageListBox.SelectedIndex = 0
-               ObjectManager.RemoveOccupant(CInt(form.MessageListBox.SelectedItem.ToString))
+               Assert.Equal(1, form.stoneTriggersList.Items.Count)
+               form.stoneTriggersList.SelectedIndex = 0
+               ObjectManager.RemoveOccupant(CInt(form.stoneTriggersList.SelectedItem.ToString))
                Assert.DoesNotContain(1, Obj(0).Occupants)
-               Assert.Equal(0, form.MessageListBox.Items.Count)
+               Assert.Equal(0, form.stoneTriggersList.Items.Count)
            End Sub)
     End Sub
 

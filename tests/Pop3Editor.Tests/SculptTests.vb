@@ -34,26 +34,26 @@ Public Class SculptTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Dim form As fmain = Flat()
         Ui(Sub()
-               form.DirectRadioButton.PerformClick()
+               form.brushSizeMedRadio.PerformClick()
                form.RadioButton4.PerformClick()
-               form.TlsRadioButton.PerformClick()
+               form.crossShapeRadio.PerformClick()
                GameWorld.MapOffsetX = 0
            End Sub)
     End Sub
 
     ''' <summary>Moves the mouse to the point of the view over world (x, z) and returns it.</summary>
     Private Shared Function MoveTo(ByVal form As fmain, ByVal x As Single, ByVal z As Single) As Point
-        Dim size As Size = Ui(Function() form.LogoPictureBox.ClientSize)
+        Dim size As Size = Ui(Function() form.renderPreview.ClientSize)
         Dim spot As New Point(CInt(x * size.Width / 4096), CInt(z * size.Height / 4096))
-        Mouse(form.LogoPictureBox, "MouseMove", MouseButtons.None, spot.X, spot.Y)
+        Mouse(form.renderPreview, "MouseMove", MouseButtons.None, spot.X, spot.Y)
         Return spot
     End Function
 
     ''' <summary>Holds a button over the view for some frames.</summary>
     Private Shared Sub Hold(ByVal form As fmain, ByVal spot As Point, ByVal button As MouseButtons)
-        Mouse(form.LogoPictureBox, "MouseDown", button, spot.X, spot.Y)
+        Mouse(form.renderPreview, "MouseDown", button, spot.X, spot.Y)
         Wait(150)
-        Mouse(form.LogoPictureBox, "MouseUp", button, spot.X, spot.Y)
+        Mouse(form.renderPreview, "MouseUp", button, spot.X, spot.Y)
     End Sub
 
     Private Shared Function Raw(ByVal x As Integer, ByVal z As Integer) As Short
@@ -66,7 +66,7 @@ Public Class SculptTests
 
     ''' <summary>The size radios (Point to Large), then the shape radios (Square, Cross, VerticalLine, HorizontalLine).</summary>
     Private Shared Function Radios(ByVal form As fmain) As RadioButton()
-        Return {form.RadioButton1, form.OtherRadioButton, form.DirectRadioButton, form.RadioButton2, form.StartTlsRadioButton, form.TlsRadioButton, form.SslRadioButton, form.PlainRadioButton}
+        Return {form.RadioButton1, form.brushSizeSmallRadio, form.brushSizeMedRadio, form.RadioButton2, form.squareShapeRadio, form.crossShapeRadio, form.verticalLineShapeRadio, form.horizontalLineShapeRadio}
     End Function
 
     Private Shared Sub Click(ByVal ParamArray radios() As RadioButton)
@@ -94,7 +94,7 @@ Public Class SculptTests
                Next
                ' A new window starts on the radios of the sculptor's start values: Medium, Soft, Cross.
                Using fresh As New fmain()
-                   Assert.True(fresh.DirectRadioButton.Checked And fresh.RadioButton4.Checked And fresh.TlsRadioButton.Checked And fresh.TrackBar1.Value = 18)
+                   Assert.True(fresh.brushSizeMedRadio.Checked And fresh.RadioButton4.Checked And fresh.crossShapeRadio.Checked And fresh.TrackBar1.Value = 18)
                End Using
            End Sub)
     End Sub
@@ -125,7 +125,7 @@ Public Class SculptTests
     Public Sub BrushTypeChoosesTheSculptingCallOnlyInTerrainModeOverTheLand()
         Dim form As fmain = Flat()
         Dim spot As Point = MoveTo(form, 1280, 1600)
-        Click(form.DirectRadioButton, form.TlsRadioButton, form.RadioButton4)
+        Click(form.brushSizeMedRadio, form.crossShapeRadio, form.RadioButton4)
         Ui(Sub() GameWorld.HeightDifference(40, 50, 503))
         ' Soft: the left button floods the ground under the brush up to just under the peak, the right one drains it.
         Hold(form, spot, MouseButtons.Left)
@@ -198,10 +198,10 @@ Public Class SculptTests
     <Fact>
     Public Sub BrushSnapsTo32UnitsOnTheGroundAndWrapsCellsAtTheMapEdge()
         Dim form As fmain = Flat()
-        Dim width As Integer = Ui(Function() form.LogoPictureBox.ClientSize.Width)
+        Dim width As Integer = Ui(Function() form.renderPreview.ClientSize.Width)
         For pixel As Integer = 300 To 304
             Dim x As Integer = pixel
-            Mouse(form.LogoPictureBox, "MouseMove", MouseButtons.None, x, 300)
+            Mouse(form.renderPreview, "MouseMove", MouseButtons.None, x, 300)
             Ui(Sub()
                    EngineContext.RenderFrame()
                    Dim centre As TV_3DVECTOR = EngineContext.DialogState.GetSpherePosition(0)
@@ -302,7 +302,7 @@ Public Class SculptTests
                Assert.Equal({"OT_Followers 2 2 195 116", "OT_Followers 2 2 61 116"}, From o In GameWorld.Objects.Take(ObjectManager.LastObjectIndex + 1) Where Not o.IsFree Select String.Join(" ", o.ObjectClass, o.ModelType, o.Owner, o.TileX, o.TileZ))
                ' File > New leaves the object table at one free slot, as at start.
                ObjectManager.ClearAllObjects()
-               form.OptionsMenuItem.PerformClick()
+               form.newMenuItem.PerformClick()
            End Sub)
     End Sub
 

@@ -12,11 +12,11 @@ Public Class StartTests
                ' Nothing is selected at start, so Delete releases nothing.
                Assert.Equal(-1, Editor.SelectionAtStart)
                ' With the mouse over the middle of the view, the Medium Cross brush shows 12 of its 25 spheres.
-               InputHandler.MouseX = form.LogoPictureBox.Width \ 2
-               InputHandler.MouseY = form.LogoPictureBox.Height \ 2
+               InputHandler.MouseX = form.renderPreview.Width \ 2
+               InputHandler.MouseY = form.renderPreview.Height \ 2
                EngineContext.RenderFrame()
                Assert.Equal(12, Enumerable.Range(0, 25).Count(Function(i) EngineContext.DialogState.IsSphereEnabled(i)))
-               Assert.Equal([Enum].GetValues(GetType(ObjectManager.E_ObjectClass)).Length, form.PortComboBox.Items.Count)
+               Assert.Equal([Enum].GetValues(GetType(ObjectManager.E_ObjectClass)).Length, form.objectFamilyCombo.Items.Count)
            End Sub)
         Dim frame As Integer = Ui(Function() EngineContext.FrameIndex)
         Wait(200)
