@@ -1,5 +1,5 @@
 ''' <summary>
-''' The block editor: shows the height map of EngineContext.SharedState and the block copied from it.
+''' The block editor: shows the height map of EngineContext.BlockView and the block copied from it.
 ''' A left drag on the map outlines and copies a block, a right click pastes it with its top-left
 ''' corner there, and the buttons clear the outlined cells, flip or rotate the block, or apply the
 ''' map to the level.
@@ -32,7 +32,7 @@ Public Class BlockEditorForm
         selY = Math.Min(startY, y)
         selOX = Math.Max(startX, x)
         selOY = Math.Max(startY, y)
-        EngineContext.SharedState.RenderWithSelection(selX, selY, selOX, selOY)
+        EngineContext.BlockView.RenderWithSelection(selX, selY, selOX, selOY)
     End Sub
 
     Private Sub PressMap(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MapPicture.MouseDown
@@ -41,7 +41,7 @@ Public Class BlockEditorForm
             startY = ToCell(e.Y, MapPicture.Height)
         ElseIf e.Button = MouseButtons.Right Then
             ' A block that runs past the map's edge raises in PasteAt.
-            Reported("Paste block", Sub() EngineContext.SharedState.PasteAt(ToCell(e.X, MapPicture.Width), ToCell(e.Y, MapPicture.Height)))
+            Reported("Paste block", Sub() EngineContext.BlockView.PasteAt(ToCell(e.X, MapPicture.Width), ToCell(e.Y, MapPicture.Height)))
         End If
     End Sub
 
@@ -54,24 +54,24 @@ Public Class BlockEditorForm
     Private Sub ReleaseMap(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MapPicture.MouseUp
         If e.Button = MouseButtons.Left Then
             SetSelection(e)
-            EngineContext.SharedState.CopySelection(selX, selY, selOX, selOY)
+            EngineContext.BlockView.CopySelection(selX, selY, selOX, selOY)
         End If
     End Sub
 
     Private Sub ClearBlock(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
-        EngineContext.SharedState.ClearSelection(selX, selY, selOX, selOY)
+        EngineContext.BlockView.ClearSelection(selX, selY, selOX, selOY)
     End Sub
 
     Private Sub FlipBlockRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlipRowsButton.Click
-        Reported("Flip rows", Sub() EngineContext.SharedState.FlipRows())
+        Reported("Flip rows", Sub() EngineContext.BlockView.FlipRows())
     End Sub
 
     Private Sub FlipBlockColumns(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlipColumnsButton.Click
-        Reported("Flip columns", Sub() EngineContext.SharedState.FlipColumns())
+        Reported("Flip columns", Sub() EngineContext.BlockView.FlipColumns())
     End Sub
 
     Private Sub RotateBlock(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateButton.Click
-        Reported("Rotate block", Sub() EngineContext.SharedState.Rotate())
+        Reported("Rotate block", Sub() EngineContext.BlockView.Rotate())
     End Sub
 
     ''' <summary>
@@ -91,8 +91,8 @@ Public Class BlockEditorForm
     ''' minimap from it.
     ''' </summary>
     Private Sub ApplyMap(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
-        EngineContext.SharedState.ApplyToMap()
-        TextureLoader.Cache.RenderMapImages()
+        EngineContext.BlockView.ApplyToMap()
+        TextureLoader.MapRenderer.RenderMapImages()
     End Sub
 
 End Class

@@ -17,10 +17,10 @@ Module EngineContext
     Public LightSystem As TVLightEngine
     Public Mesh As TVMesh
     Public MathLibrary As TVMathLibrary
-    Public SharedState As HeightmapView
+    Public BlockView As HeightmapView
     Public FrameIndex As Integer
     Public LastFrame As Integer
-    Public DialogState As TerrainSculptor
+    Public Sculptor As TerrainSculptor
     Public LightHost As LightEngineHost
     ''' <summary>
     ''' Evaluated once, when the module is first used; the suffix comes from
@@ -75,9 +75,9 @@ Module EngineContext
         Next
         ObjectManager.StoreMesh("doo8BSheets", Scene.CreateMeshBuilder())
 
-        DialogState = New TerrainSculptor()
-        DialogState.CreateSpheres()
-        SharedState = New HeightmapView()
+        Sculptor = New TerrainSculptor()
+        Sculptor.CreateSpheres()
+        BlockView = New HeightmapView()
         IsRunning = True
         FrameTimer.Start()
     End Sub
@@ -95,7 +95,7 @@ Module EngineContext
     ''' One frame: the brush follows the mouse, a held button sculpts, the scene renders.
     ''' </summary>
     Public Sub RenderFrame()
-        DialogState.RenderSpheres()
+        Sculptor.RenderSpheres()
         InputHandler.ApplyBrush()
         Scene.RenderAllMeshes()
         Engine.RenderToScreen()

@@ -65,7 +65,7 @@ Module GameWorld
     ''' Both ends are inclusive.
     ''' </summary>
     Public Function RandomBetween(ByVal low As Integer, ByVal high As Integer) As Integer
-        Return TextureLoader.Store.RandomRange(low, high)
+        Return TextureLoader.Generator.RandomRange(low, high)
     End Function
 
     ''' <summary>

@@ -19,9 +19,9 @@ Module InputHandler
     ''' </summary>
     Public ButtonsHeld As MouseButtons
     ''' <summary>
-    ''' The next left click places an object of class PendingCountA and type PendingCountB.
+    ''' The next left click places an object of class PendingClass and type PendingType.
     ''' </summary>
-    Public IsBuildingPending As Boolean
+    Public IsObjectPending As Boolean
     ''' <summary>
     ''' The next left click on an object adds it as an occupant of the selected trigger.
     ''' </summary>
@@ -32,15 +32,15 @@ Module InputHandler
     ''' </summary>
     Public Sub ApplyBrush()
         If CurrentMode <> InputMode.Terrain Then Exit Sub
-        Select Case EngineContext.DialogState.GetBrushType()
+        Select Case EngineContext.Sculptor.GetBrushType()
             Case TerrainSculptor.BrushType.Hard
-                If ButtonsHeld = MouseButtons.Left Then EngineContext.DialogState.RaiseTerrain()
-                If ButtonsHeld = MouseButtons.Right Then EngineContext.DialogState.LowerTerrain()
+                If ButtonsHeld = MouseButtons.Left Then EngineContext.Sculptor.RaiseTerrain()
+                If ButtonsHeld = MouseButtons.Right Then EngineContext.Sculptor.LowerTerrain()
             Case TerrainSculptor.BrushType.Soft
-                If ButtonsHeld = MouseButtons.Left Then EngineContext.DialogState.FloodToPeak()
-                If ButtonsHeld = MouseButtons.Right Then EngineContext.DialogState.DrainTerrain(1)
+                If ButtonsHeld = MouseButtons.Left Then EngineContext.Sculptor.FloodToPeak()
+                If ButtonsHeld = MouseButtons.Right Then EngineContext.Sculptor.DrainTerrain(1)
             Case TerrainSculptor.BrushType.Smooth
-                If ButtonsHeld = MouseButtons.Left Then EngineContext.DialogState.LevelToAverage()
+                If ButtonsHeld = MouseButtons.Left Then EngineContext.Sculptor.LevelToAverage()
         End Select
     End Sub
 
@@ -53,11 +53,11 @@ Module InputHandler
         Dim pick As TVCollisionResult = EngineContext.Scene.MousePick(MouseX, MouseY, 2)
         If Not pick.IsCollision Then Return False
         Dim impact As TV_3DVECTOR = pick.GetCollisionImpact
-        If IsBuildingPending Then
-            IsBuildingPending = False
+        If IsObjectPending Then
+            IsObjectPending = False
             Dim record As New GameWorld.ObjectRecord
-            record.ObjectClass = CType(ObjectManager.PendingCountA, ObjectManager.E_ObjectClass)
-            record.ModelType = ObjectManager.PendingCountB
+            record.ObjectClass = CType(ObjectManager.PendingClass, ObjectManager.E_ObjectClass)
+            record.ModelType = ObjectManager.PendingType
             record.Owner = Math.Max(My.Forms.fmain.objectPlayerOwnCombo.SelectedIndex, 0)
             ReDim record.Occupants(9)
             Dim width As Single = GameWorld.Land.GetLandRealWidth()

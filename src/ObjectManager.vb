@@ -7,7 +7,7 @@ Partial Friend Module ObjectManager
     ''' New String(3) gives four entries, 0 to 3.
     ''' </summary>
     Public _labelNames() As String = New String(3) {}
-    Public PendingCountA, PendingCountB As Integer
+    Public PendingClass, PendingType As Integer
     Public PendingCountC As Integer
     Public GeneralObjectCount As Integer
 
@@ -660,7 +660,7 @@ Partial Friend Module ObjectManager
         GameWorld.Objects(slot).ObjectClass = E_ObjectClass.OT_General
         GameWorld.Objects(slot).ModelType = 6
         GameWorld.Objects(slot).Mesh = New TVMesh
-        GameWorld.Objects(slot).Mesh = EngineContext.Scene.CreateBillboard(TextureLoader._firstTextureId, GameWorld.Land.GetLandRealWidth - 20 - (cellX * 16), GameWorld.Land.GetHeight((cellX * 16), (cellZ * 16)), cellZ * 16, 57, 157)
+        GameWorld.Objects(slot).Mesh = EngineContext.Scene.CreateBillboard(TextureLoader._highTextureId, GameWorld.Land.GetLandRealWidth - 20 - (cellX * 16), GameWorld.Land.GetHeight((cellX * 16), (cellZ * 16)), cellZ * 16, 57, 157)
         GameWorld.Objects(slot).Mesh.SetMeshName(StringResolver.DecodeString(1445701303) & slot)
         GameWorld.Objects(slot).GeneralId = GeneralObjectCount
         ' This assigns the caller's array itself, so the array from the ReDim above is replaced,
@@ -745,7 +745,7 @@ Partial Friend Module ObjectManager
         ' 2 is E_GeneralTypes.Discovery, under class OT_General.
         GameWorld.Objects(slot).ModelType = 2
         GameWorld.Objects(slot).Mesh = New TVMesh
-        GameWorld.Objects(slot).Mesh = EngineContext.Scene.CreateBillboard(TextureLoader._tallTextureId, GameWorld.Land.GetLandRealWidth - 20 - (cellX * 16), GameWorld.Land.GetHeight((cellX * 16), (cellZ * 16)), cellZ * 16, 57, 257)
+        GameWorld.Objects(slot).Mesh = EngineContext.Scene.CreateBillboard(TextureLoader._lowTextureId, GameWorld.Land.GetLandRealWidth - 20 - (cellX * 16), GameWorld.Land.GetHeight((cellX * 16), (cellZ * 16)), cellZ * 16, 57, 257)
         GameWorld.Objects(slot).Mesh.SetMeshName(StringResolver.DecodeString(1445700921) & CStr(slot))
         GameWorld.Objects(slot).SpellParamA = paramA
         GameWorld.Objects(slot).SpellParamB = paramB
@@ -764,7 +764,7 @@ Partial Friend Module ObjectManager
         GameWorld.Objects(slot).ObjectClass = E_ObjectClass.OT_Effect
         GameWorld.Objects(slot).ModelType = CInt(effect)
         GameWorld.Objects(slot).Mesh = New TVMesh
-        GameWorld.Objects(slot).Mesh = EngineContext.Scene.CreateBillboard(TextureLoader._thirdTextureId, GameWorld.Land.GetLandRealWidth - 20 - (cellX * 16), GameWorld.Land.GetHeight((cellX * 16), (cellZ * 16)), cellZ * 16, 57, 157)
+        GameWorld.Objects(slot).Mesh = EngineContext.Scene.CreateBillboard(TextureLoader._offTextureId, GameWorld.Land.GetLandRealWidth - 20 - (cellX * 16), GameWorld.Land.GetHeight((cellX * 16), (cellZ * 16)), cellZ * 16, 57, 157)
         GameWorld.Objects(slot).Mesh.SetMeshName(StringResolver.DecodeString(1445700914) & CStr(slot))
         ' EffectX is stored already mirrored, so for cell 10 it is land width - 20 - 160.
         GameWorld.Objects(slot).EffectX = CInt(GameWorld.Land.GetLandRealWidth - 20 - (cellX * 16))

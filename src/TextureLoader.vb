@@ -1,21 +1,21 @@
 Imports MTV3D65
 
 Module TextureLoader
-    Public _firstTextureId As Integer
-    Public _tallTextureId As Integer
-    Public _thirdTextureId As Integer
+    Public _highTextureId As Integer
+    Public _lowTextureId As Integer
+    Public _offTextureId As Integer
     ''' <summary>
     ''' Ends with a backslash because file names are appended to it directly.
     ''' </summary>
     Public _texturePath As String = Application.StartupPath + "\Textures\"
 
-    Public Cache As New TerrainMapRenderer
-    Public Store As New MapGenerator
+    Public MapRenderer As New TerrainMapRenderer
+    Public Generator As New MapGenerator
     Sub LoadTextures()
         'button
-        _firstTextureId = EngineContext.TextureFactory.LoadTexture(_texturePath + "high.bmp", "button_high", 77, 177, CType(&HFFFAFFAC, CONST_TV_COLORKEY))
-        _tallTextureId = EngineContext.TextureFactory.LoadTexture(_texturePath + "low.bmp", "button_low", 77, 277, CType(&HFFFAFFAC, CONST_TV_COLORKEY))
-        _thirdTextureId = EngineContext.TextureFactory.LoadTexture(_texturePath + "off.bmp", "button_off", 77, 177, CType(&HFFFAFFAC, CONST_TV_COLORKEY))
+        _highTextureId = EngineContext.TextureFactory.LoadTexture(_texturePath + "high.bmp", "button_high", 77, 177, CType(&HFFFAFFAC, CONST_TV_COLORKEY))
+        _lowTextureId = EngineContext.TextureFactory.LoadTexture(_texturePath + "low.bmp", "button_low", 77, 277, CType(&HFFFAFFAC, CONST_TV_COLORKEY))
+        _offTextureId = EngineContext.TextureFactory.LoadTexture(_texturePath + "off.bmp", "button_off", 77, 177, CType(&HFFFAFFAC, CONST_TV_COLORKEY))
     End Sub
     Function GetTextureId(ByVal t As String) As Integer
 

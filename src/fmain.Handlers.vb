@@ -33,7 +33,7 @@ Partial Public Class fmain
     ''' <summary>
     ''' Tracks window activation through Activated and Deactivate, not keyboard focus on a control.
     ''' </summary>
-    Private Sub HandleFormGotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
+    Private Sub HandleFormActivated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
         HasFocus = True
     End Sub
 
@@ -61,7 +61,7 @@ Partial Public Class fmain
         End If
     End Sub
 
-    Private Sub HandleTypeSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectFamilyCombo.SelectedIndexChanged
+    Private Sub HandleClassSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectFamilyCombo.SelectedIndexChanged
         UpdateTypeSel(objectFamilyCombo.SelectedIndex)
     End Sub
 
@@ -107,19 +107,19 @@ Partial Public Class fmain
                 Next
         End Select
         ' Stored even when no case matched, so it can be -1 or an index with no type list.
-        ObjectManager.PendingCountA = iSel
+        ObjectManager.PendingClass = iSel
     End Sub
 
 
-    Private Sub HandleLimitChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectTypeCombo.SelectedIndexChanged
-        ObjectManager.PendingCountB = CInt(ListItemHelper.GetSelectedId(objectTypeCombo))
+    Private Sub HandleTypeSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectTypeCombo.SelectedIndexChanged
+        ObjectManager.PendingType = CInt(ListItemHelper.GetSelectedId(objectTypeCombo))
     End Sub
 
-    Private Sub HandleEnableUpdates(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectCreateButton.Click
-        InputHandler.IsBuildingPending = True
+    Private Sub SpawnObjectClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectCreateButton.Click
+        InputHandler.IsObjectPending = True
     End Sub
 
-    Private Sub BrowseLoadFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click, saveAsMenuItem.Click
+    Private Sub SaveMapFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click, saveAsMenuItem.Click
 
         If SaveDialog.ShowDialog() = DialogResult.OK Then
             Call GameWorld.SaveMapData(SaveDialog.FileName)
@@ -170,63 +170,63 @@ Partial Public Class fmain
         End If
     End Sub
 
-    Private Sub ApplyAdMode0Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.Click
-        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Point)
+    Private Sub SelectPointSizeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.Click
+        EngineContext.Sculptor.SetMode(TerrainSculptor.SculptMode.Point)
     End Sub
 
-    Private Sub ApplyAdMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brushSizeSmallRadio.Click
-        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Small)
+    Private Sub SelectSmallSizeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brushSizeSmallRadio.Click
+        EngineContext.Sculptor.SetMode(TerrainSculptor.SculptMode.Small)
     End Sub
 
-    Private Sub ApplyAdMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brushSizeMedRadio.Click
-        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Medium)
+    Private Sub SelectMediumSizeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brushSizeMedRadio.Click
+        EngineContext.Sculptor.SetMode(TerrainSculptor.SculptMode.Medium)
     End Sub
 
-    Private Sub ApplyAdMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.Click
-        EngineContext.DialogState.SetMode(TerrainSculptor.SculptMode.Large)
+    Private Sub SelectLargeSizeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.Click
+        EngineContext.Sculptor.SetMode(TerrainSculptor.SculptMode.Large)
     End Sub
 
-    Private Sub ApplyAeMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.Click
-        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Soft)
+    Private Sub SelectSoftBrushClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.Click
+        EngineContext.Sculptor.SetBrushType(TerrainSculptor.BrushType.Soft)
     End Sub
 
-    Private Sub ApplyAeMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton6.Click
-        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Smooth)
+    Private Sub SelectSmoothBrushClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton6.Click
+        EngineContext.Sculptor.SetBrushType(TerrainSculptor.BrushType.Smooth)
     End Sub
 
-    Private Sub ApplyAeMode5Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.Click
-        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Hard)
+    Private Sub SelectHardBrushBottomClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.Click
+        EngineContext.Sculptor.SetBrushType(TerrainSculptor.BrushType.Hard)
     End Sub
 
-    Private Sub ApplyAeMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.Click
-        EngineContext.DialogState.SetBrushType(TerrainSculptor.BrushType.Hard)
+    Private Sub SelectHardBrushTopClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.Click
+        EngineContext.Sculptor.SetBrushType(TerrainSculptor.BrushType.Hard)
     End Sub
 
-    Private Sub ApplyAfMode0Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles squareShapeRadio.Click
-        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.Square)
+    Private Sub SelectSquareShapeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles squareShapeRadio.Click
+        EngineContext.Sculptor.SetBrushShape(TerrainSculptor.BrushShape.Square)
     End Sub
 
-    Private Sub ApplyAfMode1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles crossShapeRadio.Click
-        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.Cross)
+    Private Sub SelectCrossShapeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles crossShapeRadio.Click
+        EngineContext.Sculptor.SetBrushShape(TerrainSculptor.BrushShape.Cross)
     End Sub
 
-    Private Sub ApplyAfMode2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles verticalLineShapeRadio.Click
-        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.VerticalLine)
+    Private Sub SelectVerticalLineShapeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles verticalLineShapeRadio.Click
+        EngineContext.Sculptor.SetBrushShape(TerrainSculptor.BrushShape.VerticalLine)
     End Sub
 
-    Private Sub ApplyAfMode3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles horizontalLineShapeRadio.Click
-        EngineContext.DialogState.SetBrushShape(TerrainSculptor.BrushShape.HorizontalLine)
+    Private Sub SelectHorizontalLineShapeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles horizontalLineShapeRadio.Click
+        EngineContext.Sculptor.SetBrushShape(TerrainSculptor.BrushShape.HorizontalLine)
     End Sub
 
     Private Sub ApplySliderScale(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar1.Scroll
         ' Each slider step adds 0.2 to the speed. For example, a value of 7 gives 1.4.
-        EngineContext.DialogState.SetSpeed(CSng(TrackBar1.Value * 0.2))
+        EngineContext.Sculptor.SetSpeed(CSng(TrackBar1.Value * 0.2))
     End Sub
 
     Private Sub RefreshToolPreview(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        ' Skips rendering while no cache exists yet.
-        If TextureLoader.Cache IsNot Nothing Then
-            TextureLoader.Cache.RenderMapImages()
+        ' Skips rendering while no renderer exists yet.
+        If TextureLoader.MapRenderer IsNot Nothing Then
+            TextureLoader.MapRenderer.RenderMapImages()
         End If
     End Sub
 
@@ -234,24 +234,24 @@ Partial Public Class fmain
 
     End Sub
 
-    Private Sub SelectToolModeOneClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton22.Click
+    Private Sub SelectMirrorZClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton22.Click
         ' Each mode change is followed by a re-render so the preview matches the new mode.
-        TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.MirrorZ
-        TextureLoader.Cache.RenderMapImages()
+        TextureLoader.MapRenderer.MapMode = TerrainMapRenderer.ToolMode.MirrorZ
+        TextureLoader.MapRenderer.RenderMapImages()
     End Sub
 
-    Private Sub SelectToolModeZeroClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton23.Click
-        TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.MirrorX
-        TextureLoader.Cache.RenderMapImages()
+    Private Sub SelectMirrorXClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton23.Click
+        TextureLoader.MapRenderer.MapMode = TerrainMapRenderer.ToolMode.MirrorX
+        TextureLoader.MapRenderer.RenderMapImages()
     End Sub
 
-    Private Sub SelectToolModeTwoClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton21.Click
-        TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.MirrorXZ
-        TextureLoader.Cache.RenderMapImages()
+    Private Sub SelectMirrorXZClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton21.Click
+        TextureLoader.MapRenderer.MapMode = TerrainMapRenderer.ToolMode.MirrorXZ
+        TextureLoader.MapRenderer.RenderMapImages()
     End Sub
 
-    Private Sub ResetToolState(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
-        TextureLoader.Cache.RotateTerrain()
+    Private Sub ApplySymmetryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        TextureLoader.MapRenderer.RotateTerrain()
     End Sub
 
     Private Sub LoadScriptFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
@@ -290,7 +290,7 @@ Partial Public Class fmain
         System.Windows.Forms.Application.DoEvents()
 
         ' CInt throws InvalidCastException if ComboBox1 holds text that is not a number.
-        TextureLoader.Store.Generate(CInt(ComboBox1.Text), _scriptSource, ScriptError, StatsText)
+        TextureLoader.Generator.Generate(CInt(ComboBox1.Text), _scriptSource, ScriptError, StatsText)
 
         Button5.Enabled = True
         ' Cleared first so the box shows only this run's errors and stats.
@@ -302,10 +302,10 @@ Partial Public Class fmain
         ' Walks the full 128 x 128 cell grid, indices 0 to 127.
         For X = 0 To 127
             For Y = 0 To 127
-                If (TextureLoader.Store.Cells(X, Y) > 0) Then
+                If (TextureLoader.Generator.Cells(X, Y) > 0) Then
                     ' A positive impact maps to impact / 5 + 3, rounded by CInt to the nearest
                     ' even on a tie. For example, 20 gives 7 and 12 gives 5.4, which becomes 5.
-                    GameWorld.HeightDifference(X, Y, CInt(TextureLoader.Store.Cells(X, Y) / 5 + 3))
+                    GameWorld.HeightDifference(X, Y, CInt(TextureLoader.Generator.Cells(X, Y) / 5 + 3))
                 Else
                     ' Cells with zero or negative impact all get the same fixed -5.
                     GameWorld.HeightDifference(X, Y, -5)
@@ -326,7 +326,7 @@ Partial Public Class fmain
     End Sub
 
     Private Sub HandleRefreshTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
-        TextBox1.Text = TextureLoader.Store.LogText
+        TextBox1.Text = TextureLoader.Generator.LogText
     End Sub
 
     Private Sub SelectObjectIndex(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
@@ -359,8 +359,8 @@ Partial Public Class fmain
 
     Private Sub OpenBlockEditor(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BlockEditorMenuItem.Click
         My.Forms.BlockEditorForm.Visible = True
-        EngineContext.SharedState.ReloadHeights()
-        EngineContext.SharedState.RenderWithSelection(0, 0, 0, 0)
+        EngineContext.BlockView.ReloadHeights()
+        EngineContext.BlockView.RenderWithSelection(0, 0, 0, 0)
     End Sub
 
     Private Sub FlagGeneralObjectSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles addTriggerButton.Click
@@ -371,7 +371,7 @@ Partial Public Class fmain
         End If
     End Sub
 
-    Private Sub ConfirmDeleteObject(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles deleteTriggerButton.Click
+    Private Sub ConfirmRemoveOccupant(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles deleteTriggerButton.Click
         ' The user confirms before the selection is checked. Answering Yes with nothing selected
         ' does nothing.
         If MsgBox(StringResolver.DecodeString(1445696283), vbYesNo, StringResolver.DecodeString(1445696306)) = vbYes Then

@@ -53,11 +53,11 @@ Public Class BlockEditorTests
         Drag(blocks, 10, 20, 12, 21)
         Ui(Sub()
                ' A drag always copies the region it outlines, so the view is called for a clear of one cell.
-               EngineContext.SharedState.ClearSelection(100, 100, 100, 100)
+               EngineContext.BlockView.ClearSelection(100, 100, 100, 100)
                blocks.RotateButton.PerformClick()
                Assert.Equal(New Size(2, 3), blocks.SelectionPicture.Image.Size)
                Using box As New PictureBox()
-                   EngineContext.SharedState.DrawTo(box)
+                   EngineContext.BlockView.DrawTo(box)
                    Assert.Equal(New Size(2, 3), box.Image.Size)
                End Using
            End Sub)
@@ -125,7 +125,7 @@ Public Class BlockEditorTests
     Public Sub AFlipOrRotateBeforeACopyIsReported()
         ' The one HeightmapView made at start keeps the last copy while the editor runs; a new one
         ' is what the program has on a fresh start, before any copy.
-        Ui(Sub() EngineContext.SharedState = New HeightmapView())
+        Ui(Sub() EngineContext.BlockView = New HeightmapView())
         Dim blocks As BlockEditorForm = Open()
         Ui(Sub()
                For Each button As Button In {blocks.FlipRowsButton, blocks.FlipColumnsButton, blocks.RotateButton}

@@ -29,7 +29,7 @@ Public Class ErrorDialogTests
                ' A placed object without a mesh makes the mirror throw inside its Try.
                Dim slot As Integer = ObjectManager.AllocateSlot()
                GameWorld.Objects(slot).IsFree = False
-               TextureLoader.Cache.MapMode = TerrainMapRenderer.ToolMode.MirrorX
+               TextureLoader.MapRenderer.MapMode = TerrainMapRenderer.ToolMode.MirrorX
                form.MainTabControl.SelectedTab = form.TabPage1
                Try
                    form.Button7.PerformClick()

@@ -67,10 +67,10 @@ Public Class ObjectTests
         Dim form As fmain = Fresh()
         Ui(Sub()
                form.objectFamilyCombo.SelectedIndex = 2
-               Assert.Equal(2, ObjectManager.PendingCountA)
+               Assert.Equal(2, ObjectManager.PendingClass)
                Assert.Equal([Enum].GetValues(GetType(ObjectManager.E_BuildingTypes)).Length, form.objectTypeCombo.Items.Count)
                form.objectTypeCombo.SelectedIndex = 4
-               Assert.Equal(CInt(ObjectManager.E_BuildingTypes.Temple), ObjectManager.PendingCountB)
+               Assert.Equal(CInt(ObjectManager.E_BuildingTypes.Temple), ObjectManager.PendingType)
                form.objectFamilyCombo.SelectedIndex = 3
                Assert.Equal(0, form.objectTypeCombo.Items.Count)
            End Sub)
@@ -83,7 +83,7 @@ Public Class ObjectTests
         Dim hill As New Point(CInt(LandAt(100, 100).X / 32), CInt(LandAt(100, 100).Y / 32))
         Ui(Sub() GameWorld.HeightDifference(hill.X, hill.Y, 503))
         Spawn(1, 1, 1, 100, 100)
-        Assert.False(Ui(Function() InputHandler.IsBuildingPending))
+        Assert.False(Ui(Function() InputHandler.IsObjectPending))
         Spawn(2, 0, 2, 300, 100)
         Spawn(5, 8, 3, 100, 300)
         Spawn(6, 5, 0, 300, 300)
@@ -244,7 +244,7 @@ Public Class ObjectTests
                GetType(fmain).GetField("_scriptSource", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, "one" & vbCrLf & "two" & vbCrLf)
                form.ComboBox1.Text = "3"
                form.Button5.PerformClick()
-               Assert.Equal(3, TextureLoader.Store.PlayerCount)
+               Assert.Equal(3, TextureLoader.Generator.PlayerCount)
                Assert.True(form.Button5.Enabled)
                ' No command is recognised, so every cell becomes water.
                Assert.Equal(-5, GameWorld.HeightMap(40, 70))
@@ -262,9 +262,9 @@ Public Class ObjectTests
     Public Sub PlacedScriptObjectsGetTheirRecordBesideTheSceneryAndFollowersTheirClassTypeAndOwnSlot()
         Fresh()
         Ui(Sub()
-               TextureLoader.Store.PlayerCount = 0
-               TextureLoader.Store.Cells(40, 50) = 10
-               GetType(MapGenerator).GetMethod("PlaceObjects", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(TextureLoader.Store, New Object() {3, 2, 4, 1, 10, 0, 40, 50, 40, 50})
+               TextureLoader.Generator.PlayerCount = 0
+               TextureLoader.Generator.Cells(40, 50) = 10
+               GetType(MapGenerator).GetMethod("PlaceObjects", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(TextureLoader.Generator, New Object() {3, 2, 4, 1, 10, 0, 40, 50, 40, 50})
                Assert.Equal(9, Obj(0).ModelType)
                With Obj(1)
                    Assert.False(.IsFree)
@@ -275,14 +275,14 @@ Public Class ObjectTests
                    Assert.Equal(30.0F, .Angle)
                End With
                Dim placeObject As MethodInfo = GetType(MapGenerator).GetMethod("PlaceObject", BindingFlags.Instance Or BindingFlags.NonPublic)
-               placeObject.Invoke(TextureLoader.Store, New Object() {20, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Shaman, 1})
+               placeObject.Invoke(TextureLoader.Generator, New Object() {20, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Shaman, 1})
                Assert.Equal(ObjectManager.E_ObjectClass.OT_Followers, Obj(2).ObjectClass)
                Assert.Equal(CInt(ObjectManager.E_FollowerTypes.Shaman), Obj(2).ModelType)
 
                ' After a clear, each follower takes a freed slot of its own and keeps it.
                ObjectManager.ClearAllObjects()
-               placeObject.Invoke(TextureLoader.Store, New Object() {20, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Brave, 1})
-               placeObject.Invoke(TextureLoader.Store, New Object() {21, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Warrior, 1})
+               placeObject.Invoke(TextureLoader.Generator, New Object() {20, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Brave, 1})
+               placeObject.Invoke(TextureLoader.Generator, New Object() {21, 30, ObjectManager.E_ObjectClass.OT_Followers, ObjectManager.E_FollowerTypes.Warrior, 1})
                Assert.False(Obj(0).IsFree)
                Assert.Equal(CInt(ObjectManager.E_FollowerTypes.Brave), Obj(0).ModelType)
                Assert.False(Obj(1).IsFree)

@@ -22,7 +22,7 @@ Public Class SculptTests
                GameWorld.UpdateHeightmap(0, 0, -1, -1)
                ObjectManager.ClearAllObjects()
                InputHandler.CurrentMode = InputHandler.InputMode.Terrain
-               InputHandler.IsBuildingPending = False
+               InputHandler.IsObjectPending = False
                InputHandler.IsSelectingMesh = False
                InputHandler.ButtonsHeld = MouseButtons.None
                form.MainTabControl.SelectedTab = form.LogTabPage
@@ -77,7 +77,7 @@ Public Class SculptTests
     Public Sub BrushRadiosAndSpeedSliderSetTheSculptor()
         Dim form As fmain = Flat()
         Ui(Sub()
-               Dim sculptor As TerrainSculptor = EngineContext.DialogState
+               Dim sculptor As TerrainSculptor = EngineContext.Sculptor
                ' The type radios give Hard, Soft, Smooth, Hard.
                Dim types() As RadioButton = {form.RadioButton3, form.RadioButton4, form.RadioButton6, form.RadioButton5}
                For k As Integer = 0 To 3
@@ -149,7 +149,7 @@ Public Class SculptTests
         Ui(Sub() InputHandler.CurrentMode = InputHandler.InputMode.Terrain)
         Hold(form, MoveTo(form, 5000, 1600), MouseButtons.Left)
         Assert.Equal(before, Ground(40, 50))
-        Assert.False(Ui(Function() EngineContext.DialogState.IsSphereEnabled(0)))
+        Assert.False(Ui(Function() EngineContext.Sculptor.IsSphereEnabled(0)))
     End Sub
 
     <Fact>
@@ -179,7 +179,7 @@ Public Class SculptTests
                    For shape As Integer = 0 To 3
                        Click(Radios(form)(size), Radios(form)(4 + shape))
                        EngineContext.RenderFrame()
-                       Dim s As TerrainSculptor = EngineContext.DialogState
+                       Dim s As TerrainSculptor = EngineContext.Sculptor
                        Dim centre As TV_3DVECTOR = s.GetSpherePosition(0)
                        Dim cells = From i In Enumerable.Range(0, 25) Where s.IsSphereEnabled(i) Select CStr((s.GetSpherePosition(i).x - centre.x) / 32) & "," & CStr((s.GetSpherePosition(i).z - centre.z) / 32)
                        Assert.Equal(counts(size, shape), cells.Count())
@@ -204,7 +204,7 @@ Public Class SculptTests
             Mouse(form.renderPreview, "MouseMove", MouseButtons.None, x, 300)
             Ui(Sub()
                    EngineContext.RenderFrame()
-                   Dim centre As TV_3DVECTOR = EngineContext.DialogState.GetSpherePosition(0)
+                   Dim centre As TV_3DVECTOR = EngineContext.Sculptor.GetSpherePosition(0)
                    Assert.Equal(0.0F, centre.x Mod 32)
                    Assert.True(Math.Abs(centre.x - x * 4096.0F / width) <= 16)
                    Assert.Equal(GameWorld.Land.GetHeight(centre.x, centre.z), centre.y)

@@ -15,7 +15,7 @@ Public Class StartTests
                InputHandler.MouseX = form.renderPreview.Width \ 2
                InputHandler.MouseY = form.renderPreview.Height \ 2
                EngineContext.RenderFrame()
-               Assert.Equal(12, Enumerable.Range(0, 25).Count(Function(i) EngineContext.DialogState.IsSphereEnabled(i)))
+               Assert.Equal(12, Enumerable.Range(0, 25).Count(Function(i) EngineContext.Sculptor.IsSphereEnabled(i)))
                Assert.Equal([Enum].GetValues(GetType(ObjectManager.E_ObjectClass)).Length, form.objectFamilyCombo.Items.Count)
            End Sub)
         Dim frame As Integer = Ui(Function() EngineContext.FrameIndex)
