@@ -215,7 +215,7 @@ Module BuildingPlacer
         ' Normals are computed once the final mesh has been chosen and scaled.
         GameWorld.Objects(index).Mesh.ComputeNormals()
 
-        My.Forms.fmain.ListBox1.Items.Add("Building " & index & " - Type: " & buildingType.ToString() & " - Tribe: " & CStr(tribe))
+        My.Forms.fmain.mapObjectsList.Items.Add("Building " & index & " - Type: " & buildingType.ToString() & " - Tribe: " & CStr(tribe))
 
     End Sub
 End Module

@@ -96,7 +96,7 @@ Module FollowerSprites
         GameWorld.Objects(t).Facing = False
 
         ' A Brave of owner 1 in slot 5 at tile 10, 20 is listed as "(5): Brave 1 10 20".
-        My.Forms.fmain.ListBox1.Items.Add("(" + CStr(t) + ")" + ": " + newtyp.ToString + " " + CStr(newowner) + " " + CStr(xt) + " " + CStr(yt))
+        My.Forms.fmain.mapObjectsList.Items.Add("(" + CStr(t) + ")" + ": " + newtyp.ToString + " " + CStr(newowner) + " " + CStr(xt) + " " + CStr(yt))
     End Function
 
 End Module

@@ -823,7 +823,7 @@ NextCell:
         mSceneryCount = 0
         mObjectsPlaced = 0
 
-        If Not My.Forms.fmain.CheckBox1.Checked Then
+        If Not My.Forms.fmain.objectOnlyCheck.Checked Then
             Dim x As Integer, y As Integer
             For x = 0 To 127
                 For y = 0 To 127
@@ -948,9 +948,9 @@ NextCell:
                         sceneryPercent = CSng(mParams(1, 0))
                         PlaceScenery(sceneryPercent, RandomRange(CInt(mParams(2, 0)), CInt(mParams(2, 1))), RandomRange(CInt(mParams(3, 0)), CInt(mParams(3, 1))), RandomRange(CInt(mParams(4, 0)), CInt(mParams(4, 1))), RandomRange(CInt(mParams(5, 0)), CInt(mParams(5, 1))))
                     Case StringResolver.DecodeString(1445699895)
-                        ' With KeepLandOption checked, the current world heights are copied in
+                        ' With objectOnlyCheck checked, the current world heights are copied in
                         ' instead. copyY runs to 128, so both arrays need index 128.
-                        If Not My.Forms.fmain.CheckBox1.Checked Then
+                        If Not My.Forms.fmain.objectOnlyCheck.Checked Then
                             ParseParams(Mid(mCurrentLine, 8), lineNo)
                             LogText &= StringResolver.DecodeString(1445699880)
                             For counter = 1 To CInt(mParams(1, 0))
@@ -986,7 +986,7 @@ NextCell:
                         End If
                     Case StringResolver.DecodeString(1445699979)
                         ParseParams(Mid(mCurrentLine, 8), lineNo)
-                        If Not My.Forms.fmain.CheckBox1.Checked Then
+                        If Not My.Forms.fmain.objectOnlyCheck.Checked Then
                             LogText &= StringResolver.DecodeString(1445700028)
                             For counter = 1 To CInt(mParams(1, 0))
                                 SmoothLand(1)

@@ -464,7 +464,7 @@ Partial Friend Module ObjectManager
             GameWorld.Objects(index).IsSelected = True
             GameWorld.Objects(index).Mesh.ShowBoundingBox(True)
             ' The class combo's item positions must equal the E_ObjectClass values, including the
-            ' jump from 8 to 10. UpdateTypeSel is given the class before cmbType's index is set.
+            ' jump from 8 to 10. UpdateTypeSel is given the class before objectTypeCombo's index is set.
             My.Forms.fmain.objectFamilyCombo.SelectedIndex = GameWorld.Objects(index).ObjectClass
             My.Forms.fmain.UpdateTypeSel(GameWorld.Objects(index).ObjectClass)
             ' Model types start at 1 and the combo starts at 0; its rows follow the type values in
@@ -548,13 +548,13 @@ Partial Friend Module ObjectManager
         ' Only the first matching row is removed. Objects added by AddGeneralObject,
         ' AddSpellObject, AddEffectObject or InitObjectSlot have no row here, so nothing is
         ' removed for them.
-        For r As Integer = 0 To My.Forms.fmain.ListBox1.Items.Count - 1
-            entry = My.Forms.fmain.ListBox1.Items(r).ToString()
+        For r As Integer = 0 To My.Forms.fmain.mapObjectsList.Items.Count - 1
+            entry = My.Forms.fmain.mapObjectsList.Items(r).ToString()
             ' The first number in the row is its slot, as the list's selection reads it, in the
             ' rows of CreateObject, PlaceBuilding and CreateFollower alike.
             entryIndex = ListItemHelper.GetId(entry)
             If entryIndex = index Then
-                My.Forms.fmain.ListBox1.Items.RemoveAt(r)
+                My.Forms.fmain.mapObjectsList.Items.RemoveAt(r)
                 Exit For
             End If
         Next
@@ -628,12 +628,12 @@ Partial Friend Module ObjectManager
         GameWorld.Objects(slot).PosZ = z
         GameWorld.Objects(slot).IsFree = False
 
-        My.Forms.fmain.ListBox1.Items.Add(StringResolver.DecodeString(1445692372) & CStr(slot) & StringResolver.DecodeString(1445695614) & objectClass.ToString() & StringResolver.DecodeString(1445696164) & modelType.ToString())
+        My.Forms.fmain.mapObjectsList.Items.Add(StringResolver.DecodeString(1445692372) & CStr(slot) & StringResolver.DecodeString(1445695614) & objectClass.ToString() & StringResolver.DecodeString(1445696164) & modelType.ToString())
         Return slot
     End Function
 
     ''' <summary>
-    ''' Only the record is filled: the mesh is an empty builder, no lstObjects row is added, and
+    ''' Only the record is filled: the mesh is an empty builder, no object list row is added, and
     ''' Angle is stored unscaled.
     ''' </summary>
     Public Sub InitObjectSlot(ByVal objectClass As E_ObjectClass, ByVal modelType As Integer, ByVal x As Integer, ByVal z As Integer, ByVal angle As Integer)
@@ -788,7 +788,7 @@ Partial Friend Module ObjectManager
                 GameWorld.Objects(k).ModelType = -1
             End If
         Next
-        My.Forms.fmain.ListBox1.Items.Clear()
+        My.Forms.fmain.mapObjectsList.Items.Clear()
         ClearSelection()
     End Sub
 

@@ -38,7 +38,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     height = 255
                 End If
                 ' Scaled heights of 1 or less draw as water with a random blue; each bitmap calls
-                ' RandomRange separately, so their water pixels can differ.
+                ' RandomBetween separately, so their water pixels can differ.
                 If height > 1 Then
                     previewImage.SetPixel(column, row, Color.FromArgb(255, CInt(height * 0.62), CInt(height * 0.42), CInt(height / 3.6)))
                     mapImage.SetPixel(column, row, Color.FromArgb(255, CInt(height * 0.62), CInt(height * 0.42), CInt(height / 3.6)))
@@ -291,7 +291,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
                     shade = 255
                 End If
                 ' The cut-off here is a scaled height above 0, not above 1, and the upper
-                ' RandomRange argument is 255 rather than 254.
+                ' RandomBetween argument is 255 rather than 254.
                 If shade > 0 Then
                     overview.SetPixel(column, row, Color.FromArgb(255, CInt(shade * 0.62), CInt(shade * 0.42), CInt(shade / 3.6)))
                 Else

@@ -554,9 +554,9 @@ Public NotInheritable Class TerrainSculptor
                     cellZ = cellZ - 127
                 End If
 
-                ' HeightDeltas holds the offset from BaseHeights as a rounded Short: (new height -
+                ' HeightMap holds the offset from BaseHeights as a rounded Short: (new height -
                 ' base) * 5 + 3. A height of 12.4 over a base of 10 stores 2.4 * 5 + 3 = 15.
-                ' BaseHeights takes the absolute cell (posX / 32), but HeightDeltas takes the cell
+                ' BaseHeights takes the absolute cell (posX / 32), but HeightMap takes the cell
                 ' relative to MapOffsetX/Z. CShort throws OverflowException outside -32768..32767.
                 GameWorld.HeightMap(cellX, cellZ) = CShort((newHeight - GameWorld.BaseHeights(CInt(posX / 32.0F), CInt(posZ / 32.0F))) * 5 + 3)
                 If posX > maxX Then

@@ -89,15 +89,12 @@ Partial Public Class fmain
     Friend WithEvents RadioButton15 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton16 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton23 As System.Windows.Forms.RadioButton
-    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
-    Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
     Friend WithEvents TrackBar2 As System.Windows.Forms.TrackBar
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents MainMenuBar As System.Windows.Forms.MenuStrip
     Friend WithEvents HelpRootMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -112,7 +112,7 @@ Partial Public Class fmain
 
 
     Private Sub HandleTypeSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectTypeCombo.SelectedIndexChanged
-        ObjectManager.PendingType = CInt(ListItemHelper.GetSelectedId(objectTypeCombo))
+        ObjectManager.PendingType = ListItemHelper.GetSelectedId(objectTypeCombo)
     End Sub
 
     Private Sub SpawnObjectClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objectCreateButton.Click
@@ -131,8 +131,8 @@ Partial Public Class fmain
     Private Sub ResetTerrain(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles newMenuItem.Click
         ObjectManager.ClearAllObjects()
         GameWorld.Objects = Nothing
-        ' Leaves exactly one slot, index 0, so BlockData is never empty. Marking it destroyed
-        ' makes bDestroyFlag checks, such as FlagGeneralObjectSelected, skip it.
+        ' Leaves exactly one slot, index 0, so Objects is never empty. Marking it destroyed
+        ' makes IsFree checks, such as FlagGeneralObjectSelected, skip it.
         ReDim GameWorld.Objects(0)
         GameWorld.Objects(0).IsFree = True
         ObjectManager.LastObjectIndex = 0
@@ -223,7 +223,7 @@ Partial Public Class fmain
         EngineContext.Sculptor.SetSpeed(CSng(TrackBar1.Value * 0.2))
     End Sub
 
-    Private Sub RefreshToolPreview(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub RefreshToolPreview(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pvtTimer.Tick
         ' Skips rendering while no renderer exists yet.
         If TextureLoader.MapRenderer IsNot Nothing Then
             TextureLoader.MapRenderer.RenderMapImages()
@@ -250,7 +250,7 @@ Partial Public Class fmain
         TextureLoader.MapRenderer.RenderMapImages()
     End Sub
 
-    Private Sub ApplySymmetryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+    Private Sub ApplySymmetryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles doSymButton.Click
         TextureLoader.MapRenderer.RotateTerrain()
     End Sub
 
@@ -269,7 +269,7 @@ Partial Public Class fmain
 
         TextBox2.Text = StringResolver.DecodeString(1445696370) & OpenDialog.SafeFileName & StringResolver.DecodeString(1445696355)
         Dim ST_Input As StreamReader = New StreamReader(OpenDialog.FileName)
-        ' The whole file is kept in _scriptSource. RunScriptClick passes it to ProcessFile.
+        ' The whole file is kept in _scriptSource. RunScriptClick passes it to Generate.
         _scriptSource = ST_Input.ReadToEnd
         ST_Input.Close()
 
@@ -285,7 +285,7 @@ Partial Public Class fmain
         RefreshTimer.Enabled = True
         Button5.Enabled = False
 
-        ' Pumps pending messages so the disabled button is repainted before ProcessFile runs on
+        ' Pumps pending messages so the disabled button is repainted before Generate runs on
         ' the UI thread.
         System.Windows.Forms.Application.DoEvents()
 
@@ -329,8 +329,8 @@ Partial Public Class fmain
         TextBox1.Text = TextureLoader.Generator.LogText
     End Sub
 
-    Private Sub SelectObjectIndex(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
-        Dim index As Integer = CInt(ListItemHelper.GetSelectedId(ListBox1))
+    Private Sub SelectObjectIndex(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mapObjectsList.SelectedIndexChanged
+        Dim index As Integer = ListItemHelper.GetSelectedId(mapObjectsList)
         ObjectManager.Selection.ObjectIndex = index
         ' -1 when the selected row is removed, as Delete does: nothing is selected then.
         If index <> -1 Then ObjectManager.SelectObject(index)
@@ -364,7 +364,7 @@ Partial Public Class fmain
     End Sub
 
     Private Sub FlagGeneralObjectSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles addTriggerButton.Click
-        ' AndAlso order matters. The -1 check must come first so BlockData is never indexed with
+        ' AndAlso order matters. The -1 check must come first so Objects is never indexed with
         ' -1, and destroyed entries are skipped before their class and type are read.
         If ObjectManager.Selection.ObjectIndex <> -1 AndAlso Not GameWorld.Objects(ObjectManager.Selection.ObjectIndex).IsFree AndAlso (GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ObjectClass = ObjectManager.E_ObjectClass.OT_General And GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ModelType = 6) Then
             InputHandler.IsSelectingMesh = True

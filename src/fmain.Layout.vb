@@ -57,7 +57,7 @@ Partial Public Class fmain
         Me.RandomTreeBrushCheckBox = New System.Windows.Forms.CheckBox()
         Me.ModifySelectionButton = New System.Windows.Forms.Button()
         Me.GroupBox9 = New System.Windows.Forms.GroupBox()
-        Me.ListBox1 = New System.Windows.Forms.ListBox()
+        Me.mapObjectsList = New System.Windows.Forms.ListBox()
         Me.DeleteItemButton = New System.Windows.Forms.Button()
         Me.UserLabel = New System.Windows.Forms.Label()
         Me.MessageCountLabel = New System.Windows.Forms.Label()
@@ -95,7 +95,7 @@ Partial Public Class fmain
         Me.ThirdTabPage = New System.Windows.Forms.TabPage()
         Me.TabPage1 = New System.Windows.Forms.TabPage()
         Me.GroupBox7 = New System.Windows.Forms.GroupBox()
-        Me.CheckBox1 = New System.Windows.Forms.CheckBox()
+        Me.objectOnlyCheck = New System.Windows.Forms.CheckBox()
         Me.TextBox1 = New System.Windows.Forms.TextBox()
         Me.Button5 = New System.Windows.Forms.Button()
         Me.Label5 = New System.Windows.Forms.Label()
@@ -105,7 +105,7 @@ Partial Public Class fmain
         Me.Button6 = New System.Windows.Forms.Button()
         Me.TextBox2 = New System.Windows.Forms.TextBox()
         Me.GroupBox8 = New System.Windows.Forms.GroupBox()
-        Me.Button7 = New System.Windows.Forms.Button()
+        Me.doSymButton = New System.Windows.Forms.Button()
         Me.RadioButton21 = New System.Windows.Forms.RadioButton()
         Me.RadioButton22 = New System.Windows.Forms.RadioButton()
         Me.RadioButton23 = New System.Windows.Forms.RadioButton()
@@ -152,7 +152,7 @@ Partial Public Class fmain
         ' Passing the container adds the timer to it, which ties the timer's lifetime to the
         ' container rather than to the control tree. A Windows Forms timer raises Tick on the UI
         ' thread, so its handlers may touch controls directly.
-        Me.Timer1 = New System.Windows.Forms.Timer(Me._components)
+        Me.pvtTimer = New System.Windows.Forms.Timer(Me._components)
         Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
         ' Every BeginInit and SuspendLayout opened here must be closed by its matching EndInit or
         ' ResumeLayout at the end of this method. A container left suspended never lays out its
@@ -696,7 +696,7 @@ Partial Public Class fmain
         '
         'GroupBox9
         '
-        Me.GroupBox9.Controls.Add(Me.ListBox1)
+        Me.GroupBox9.Controls.Add(Me.mapObjectsList)
         Me.GroupBox9.Location = New System.Drawing.Point(3, 258)
         Me.GroupBox9.Name = "GroupBox10"
         Me.GroupBox9.Size = New System.Drawing.Size(184, 378)
@@ -704,13 +704,13 @@ Partial Public Class fmain
         Me.GroupBox9.TabStop = False
         Me.GroupBox9.Text = "Item list"
         '
-        'ListBox1
+        'mapObjectsList
         '
-        Me.ListBox1.FormattingEnabled = True
-        Me.ListBox1.Location = New System.Drawing.Point(6, 29)
-        Me.ListBox1.Name = "lb_items"
-        Me.ListBox1.Size = New System.Drawing.Size(172, 342)
-        Me.ListBox1.TabIndex = 10
+        Me.mapObjectsList.FormattingEnabled = True
+        Me.mapObjectsList.Location = New System.Drawing.Point(6, 29)
+        Me.mapObjectsList.Name = "lb_items"
+        Me.mapObjectsList.Size = New System.Drawing.Size(172, 342)
+        Me.mapObjectsList.TabIndex = 10
         '
         'DeleteItemButton
         '
@@ -1057,7 +1057,7 @@ Partial Public Class fmain
         '
         'GroupBox7
         '
-        Me.GroupBox7.Controls.Add(Me.CheckBox1)
+        Me.GroupBox7.Controls.Add(Me.objectOnlyCheck)
         Me.GroupBox7.Controls.Add(Me.TextBox1)
         Me.GroupBox7.Controls.Add(Me.Button5)
         Me.GroupBox7.Controls.Add(Me.Label5)
@@ -1073,15 +1073,15 @@ Partial Public Class fmain
         Me.GroupBox7.TabStop = False
         Me.GroupBox7.Text = "Browse"
         '
-        'CheckBox1
+        'objectOnlyCheck
         '
-        Me.CheckBox1.AutoSize = True
-        Me.CheckBox1.Location = New System.Drawing.Point(12, 118)
-        Me.CheckBox1.Name = StringResolver.DecodeString(1445693807)
-        Me.CheckBox1.Size = New System.Drawing.Size(86, 17)
-        Me.CheckBox1.TabIndex = 8
-        Me.CheckBox1.Text = StringResolver.DecodeString(1445693720)
-        Me.CheckBox1.UseVisualStyleBackColor = True
+        Me.objectOnlyCheck.AutoSize = True
+        Me.objectOnlyCheck.Location = New System.Drawing.Point(12, 118)
+        Me.objectOnlyCheck.Name = StringResolver.DecodeString(1445693807)
+        Me.objectOnlyCheck.Size = New System.Drawing.Size(86, 17)
+        Me.objectOnlyCheck.TabIndex = 8
+        Me.objectOnlyCheck.Text = StringResolver.DecodeString(1445693720)
+        Me.objectOnlyCheck.UseVisualStyleBackColor = True
         '
         'TextBox1
         '
@@ -1161,7 +1161,7 @@ Partial Public Class fmain
         '
         'GroupBox8
         '
-        Me.GroupBox8.Controls.Add(Me.Button7)
+        Me.GroupBox8.Controls.Add(Me.doSymButton)
         Me.GroupBox8.Controls.Add(Me.RadioButton21)
         Me.GroupBox8.Controls.Add(Me.RadioButton22)
         Me.GroupBox8.Controls.Add(Me.RadioButton23)
@@ -1173,14 +1173,14 @@ Partial Public Class fmain
         Me.GroupBox8.TabStop = False
         Me.GroupBox8.Text = "Animations"
         '
-        'Button7
+        'doSymButton
         '
-        Me.Button7.Location = New System.Drawing.Point(119, 305)
-        Me.Button7.Name = "btnLoadModel"
-        Me.Button7.Size = New System.Drawing.Size(64, 24)
-        Me.Button7.TabIndex = 7
-        Me.Button7.Text = "Load"
-        Me.Button7.UseVisualStyleBackColor = True
+        Me.doSymButton.Location = New System.Drawing.Point(119, 305)
+        Me.doSymButton.Name = "btnLoadModel"
+        Me.doSymButton.Size = New System.Drawing.Size(64, 24)
+        Me.doSymButton.TabIndex = 7
+        Me.doSymButton.Text = "Load"
+        Me.doSymButton.UseVisualStyleBackColor = True
         '
         'RadioButton21
         '
@@ -1584,10 +1584,10 @@ Partial Public Class fmain
         Me.PictureBox1.TabIndex = 7
         Me.PictureBox1.TabStop = False
         '
-        'Timer1
+        'pvtTimer
         '
-        Me.Timer1.Enabled = True
-        Me.Timer1.Interval = 200
+        Me.pvtTimer.Enabled = True
+        Me.pvtTimer.Interval = 200
         '
         'fmain
         '

@@ -32,7 +32,7 @@ Public Class ErrorDialogTests
                TextureLoader.MapRenderer.MapMode = TerrainMapRenderer.ToolMode.MirrorX
                form.MainTabControl.SelectedTab = form.TabPage1
                Try
-                   form.Button7.PerformClick()
+                   form.doSymButton.PerformClick()
                Finally
                    GameWorld.Objects(slot).IsFree = True
                End Try

@@ -58,7 +58,7 @@ Public Class LevelFileTests
                Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Scenery, .ModelType = 2}, 1, 1)
                form.MainTabControl.SelectedTab = form.SecondTabPage
                form.DetailTabControl.SelectedTab = form.HeaderTabPage
-               form.ListBox1.SelectedIndex = 0
+               form.mapObjectsList.SelectedIndex = 0
                GameWorld.LoadBedFile(path)
                Assert.Equal(-1, ObjectManager.Selection.ObjectIndex)
            End Sub)
@@ -67,7 +67,7 @@ Public Class LevelFileTests
         Ui(Sub()
                Assert.Equal(GameWorld.BaseHeights(64, 64) + 59.4F, GameWorld.Land.GetHeight(64 * 32, 64 * 32), 3)
                ' Scenery, follower and building are listed; the others have no row.
-               Assert.Equal(3, form.ListBox1.Items.Count)
+               Assert.Equal(3, form.mapObjectsList.Items.Count)
                GameWorld.SaveMapData(again)
                form.newMenuItem.PerformClick()
            End Sub)
@@ -98,9 +98,9 @@ Public Class LevelFileTests
                ' The object list and its Delete button, on the General tab.
                form.MainTabControl.SelectedTab = form.SecondTabPage
                form.DetailTabControl.SelectedTab = form.HeaderTabPage
-               form.ListBox1.SelectedIndex = 1
+               form.mapObjectsList.SelectedIndex = 1
                form.newMenuItem.PerformClick()
-               Assert.Empty(form.ListBox1.Items)
+               Assert.Empty(form.mapObjectsList.Items)
                Assert.Equal(-1, ObjectManager.Selection.ObjectIndex)
                Assert.False(mesh.IsEnabled())
                form.DeleteItemButton.PerformClick()
@@ -111,7 +111,7 @@ Public Class LevelFileTests
                Assert.Equal(GameWorld.BaseHeights(5, 6) - 0.6F, GameWorld.Land.GetHeight(5 * 32, 6 * 32), 3)
                ' The next object takes slot 0 and its row selects and deletes it.
                Assert.Equal(0, Spawn(New GameWorld.ObjectRecord With {.ObjectClass = E_ObjectClass.OT_Scenery, .ModelType = 2}, 1, 1))
-               form.ListBox1.SelectedIndex = 0
+               form.mapObjectsList.SelectedIndex = 0
                form.DeleteItemButton.PerformClick()
                Assert.True(GameWorld.Objects(0).IsFree)
                form.newMenuItem.PerformClick()

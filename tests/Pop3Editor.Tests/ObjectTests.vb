@@ -115,8 +115,8 @@ Public Class ObjectTests
                Assert.Equal(5, GameWorld.OccupiedCells(Obj(5).TileX + 2, Obj(5).TileZ + 2))
                AssertUnder(5, LandAt(200, 300), 80)
                ' Followers, buildings and scenery write a row; a trigger does not.
-               Assert.Equal(4, form.ListBox1.Items.Count)
-               Assert.StartsWith("(0)", form.ListBox1.Items(0).ToString())
+               Assert.Equal(4, form.mapObjectsList.Items.Count)
+               Assert.StartsWith("(0)", form.mapObjectsList.Items(0).ToString())
            End Sub)
     End Sub
 
@@ -132,16 +132,16 @@ Public Class ObjectTests
                    .GeneralKind = 2 : .GeneralParamA = 7 : .GeneralParamE = 900 : .GeneralFlagB = True
                    .Occupants(4) = 1
                End With
-               form.ListBox1.SelectedIndex = 0
+               form.mapObjectsList.SelectedIndex = 0
                Assert.Equal(1, ObjectManager.Selection.ObjectIndex)
                Assert.True(Obj(1).IsSelected)
                Assert.Equal(1, form.objectFamilyCombo.SelectedIndex)
                Assert.Equal(3, form.objectTypeCombo.SelectedIndex)
                Assert.Equal(2, form.objectPlayerOwnCombo.SelectedIndex)
                ' The building type rows follow the type values, which jump from 8 to 13.
-               form.ListBox1.SelectedIndex = 1
+               form.mapObjectsList.SelectedIndex = 1
                Assert.Equal(8, form.objectTypeCombo.SelectedIndex)
-               form.ListBox1.SelectedIndex = 2
+               form.mapObjectsList.SelectedIndex = 2
                Assert.Equal(12, form.objectTypeCombo.SelectedIndex)
                InputHandler.CurrentMode = InputHandler.InputMode.Objects
            End Sub)
@@ -171,14 +171,14 @@ Public Class ObjectTests
                ' The building's row, then the follower's, each while other rows are listed.
                For Each slot As Integer In {1, 2}
                    Dim mesh As MTV3D65.TVMesh = Obj(slot).Mesh
-                   form.ListBox1.SelectedIndex = 1
+                   form.mapObjectsList.SelectedIndex = 1
                    form.DeleteItemButton.PerformClick()
                    Assert.True(Obj(slot).IsFree)
                    Assert.Null(Obj(slot).Mesh)
                    Assert.False(mesh.IsEnabled())
                Next
                Assert.False(Obj(0).IsFree)
-               Assert.StartsWith("0", form.ListBox1.Items.Cast(Of Object).Single().ToString())
+               Assert.StartsWith("0", form.mapObjectsList.Items.Cast(Of Object).Single().ToString())
            End Sub)
         Spawn(5, 0, 0, 200, 200)
         Ui(Sub() Assert.False(Obj(1).IsFree))
@@ -237,7 +237,7 @@ Public Class ObjectTests
         Dim form As fmain = Fresh()
         Spawn(1, 1, 1, 100, 100)
         Ui(Sub()
-               form.ListBox1.SelectedIndex = 0
+               form.mapObjectsList.SelectedIndex = 0
                form.MainTabControl.SelectedTab = form.TabPage1
                GameWorld.HeightMap(40, 70) = 1000
                ' The script button's file dialog is modal: the script text is stored as it stores it.
@@ -251,7 +251,7 @@ Public Class ObjectTests
                Assert.Equal(-1.6F, GameWorld.Land.GetHeight(40 * 32, 70 * 32), 3)
                Assert.True(Obj(0).IsFree)
                Assert.Equal(-1, ObjectManager.Selection.ObjectIndex)
-               Assert.Equal(0, form.ListBox1.Items.Count)
+               Assert.Equal(0, form.mapObjectsList.Items.Count)
            End Sub)
         Wait(500)
         ' The minimap shows water there too.
