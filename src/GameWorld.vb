@@ -172,7 +172,7 @@ Module GameWorld
             Case ObjectManager.E_ObjectClass.OT_Effect
                 x = CInt(record.PosX) : z = CInt(record.PosZ)
             Case Else
-                If record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And (record.ModelType = 6 Or record.ModelType = 2) Then
+                If record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And (record.ModelType = ObjectManager.E_GeneralTypes.Trigger Or record.ModelType = ObjectManager.E_GeneralTypes.Discovery) Then
                     x = CInt(record.PosX) : z = CInt(record.PosZ)
                 Else
                     x = CInt((record.PosX - 8) / 16) : z = CInt((record.PosZ - 8) / 16)
@@ -192,12 +192,12 @@ Module GameWorld
         End If
         BitConverter.GetBytes(CShort(x)).CopyTo(bytes, 3)
         BitConverter.GetBytes(CShort(z)).CopyTo(bytes, 5)
-        If record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = 2 Then
+        If record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = ObjectManager.E_GeneralTypes.Discovery Then
             Dim spell() As Integer = {record.SpellParamA, record.SpellParamB, record.SpellParamC, record.SpellParamD, record.SpellParamE}
             For k As Integer = 0 To 4
                 BitConverter.GetBytes(spell(k)).CopyTo(bytes, 7 + k * 4)
             Next
-        ElseIf record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = 6 Then
+        ElseIf record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = ObjectManager.E_GeneralTypes.Trigger Then
             bytes(7) = record.GeneralKind
             bytes(8) = record.GeneralParamA
             bytes(9) = record.GeneralParamB
@@ -223,13 +223,13 @@ Module GameWorld
         If data(2) <> 255 Then record.Owner = data(2)
         record.Angle = BitConverter.ToInt16(data, 33)
         ReDim record.Occupants(9)
-        If record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = 2 Then
+        If record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = ObjectManager.E_GeneralTypes.Discovery Then
             record.SpellParamA = BitConverter.ToInt32(data, 7)
             record.SpellParamB = BitConverter.ToInt32(data, 11)
             record.SpellParamC = BitConverter.ToInt32(data, 15)
             record.SpellParamD = BitConverter.ToInt32(data, 19)
             record.SpellParamE = BitConverter.ToInt32(data, 23)
-        ElseIf record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = 6 Then
+        ElseIf record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType = ObjectManager.E_GeneralTypes.Trigger Then
             record.GeneralKind = data(7)
             record.GeneralParamA = data(8)
             record.GeneralParamB = data(9)

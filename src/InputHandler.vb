@@ -70,9 +70,9 @@ Module InputHandler
                 Case ObjectManager.E_ObjectClass.OT_Scenery
                     ObjectManager.SpawnObject(record, CInt((width - 28 - impact.x) / 16), CInt((impact.z - 8) / 16))
                 Case ObjectManager.E_ObjectClass.OT_General, ObjectManager.E_ObjectClass.OT_Effect
-                    ' InitObjectSlot, which takes the general types other than triggers (6) and
-                    ' discoveries (2), keeps its cells unmirrored.
-                    If record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType <> 6 And record.ModelType <> 2 Then
+                    ' InitObjectSlot, which takes the general types other than triggers and
+                    ' discoveries, keeps its cells unmirrored.
+                    If record.ObjectClass = ObjectManager.E_ObjectClass.OT_General And record.ModelType <> ObjectManager.E_GeneralTypes.Trigger And record.ModelType <> ObjectManager.E_GeneralTypes.Discovery Then
                         ObjectManager.SpawnObject(record, CInt((impact.x - 8) / 16), CInt((impact.z - 8) / 16))
                     Else
                         ObjectManager.SpawnObject(record, CInt((width - 20 - impact.x) / 16), CInt(impact.z / 16))

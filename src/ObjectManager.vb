@@ -472,9 +472,9 @@ Partial Friend Module ObjectManager
             My.Forms.fmain.objectTypeCombo.SelectedIndex = If(GameWorld.Objects(index).ObjectClass = E_ObjectClass.OT_Buildings, GetEnumEntries(Of E_BuildingTypes)().IndexOfKey(GameWorld.Objects(index).ModelType), GameWorld.Objects(index).ModelType - 1)
             My.Forms.fmain.objectPlayerOwnCombo.SelectedIndex = GameWorld.Objects(index).Owner
 
-            ' 6 is E_GeneralTypes.Trigger, the type AddGeneralObject gives. Only these objects
+            ' Trigger is the type AddGeneralObject gives. Only these objects
             ' carry the occupant list and general parameters.
-            If GameWorld.Objects(index).ObjectClass = E_ObjectClass.OT_General And GameWorld.Objects(index).ModelType = 6 Then
+            If GameWorld.Objects(index).ObjectClass = E_ObjectClass.OT_General And GameWorld.Objects(index).ModelType = E_GeneralTypes.Trigger Then
                 My.Forms.fmain.stoneTriggersList.Items.Clear()
                 For slot = 0 To 9
                     ' Occupant value 0 marks an empty entry.
@@ -658,7 +658,7 @@ Partial Friend Module ObjectManager
         ReDim GameWorld.Objects(slot).Occupants(9)
 
         GameWorld.Objects(slot).ObjectClass = E_ObjectClass.OT_General
-        GameWorld.Objects(slot).ModelType = 6
+        GameWorld.Objects(slot).ModelType = E_GeneralTypes.Trigger
         GameWorld.Objects(slot).Mesh = New TVMesh
         GameWorld.Objects(slot).Mesh = EngineContext.Scene.CreateBillboard(TextureLoader._highTextureId, GameWorld.Land.GetLandRealWidth - 20 - (cellX * 16), GameWorld.Land.GetHeight((cellX * 16), (cellZ * 16)), cellZ * 16, 57, 157)
         GameWorld.Objects(slot).Mesh.SetMeshName(StringResolver.DecodeString(1445701303) & slot)
@@ -742,8 +742,7 @@ Partial Friend Module ObjectManager
         ReDim GameWorld.Objects(slot).Occupants(9)
 
         GameWorld.Objects(slot).ObjectClass = E_ObjectClass.OT_General
-        ' 2 is E_GeneralTypes.Discovery, under class OT_General.
-        GameWorld.Objects(slot).ModelType = 2
+        GameWorld.Objects(slot).ModelType = E_GeneralTypes.Discovery
         GameWorld.Objects(slot).Mesh = New TVMesh
         GameWorld.Objects(slot).Mesh = EngineContext.Scene.CreateBillboard(TextureLoader._lowTextureId, GameWorld.Land.GetLandRealWidth - 20 - (cellX * 16), GameWorld.Land.GetHeight((cellX * 16), (cellZ * 16)), cellZ * 16, 57, 257)
         GameWorld.Objects(slot).Mesh.SetMeshName(StringResolver.DecodeString(1445700921) & CStr(slot))
@@ -888,9 +887,9 @@ Partial Friend Module ObjectManager
             Case E_ObjectClass.OT_Scenery
                 slot = CreateObject(record.ObjectClass, record.ModelType, x, z, CInt(record.Angle))
             Case Else
-                If record.ObjectClass = E_ObjectClass.OT_General And record.ModelType = 6 Then
+                If record.ObjectClass = E_ObjectClass.OT_General And record.ModelType = E_GeneralTypes.Trigger Then
                     AddGeneralObject(x, z, record.GeneralKind, record.GeneralParamA, record.GeneralParamB, record.GeneralParamC, record.Occupants, record.GeneralParamD, If(record.GeneralFlagB, 1, 0), If(record.GeneralFlagA, 1, 0), record.GeneralParamE)
-                ElseIf record.ObjectClass = E_ObjectClass.OT_General And record.ModelType = 2 Then
+                ElseIf record.ObjectClass = E_ObjectClass.OT_General And record.ModelType = E_GeneralTypes.Discovery Then
                     AddSpellObject(x, z, record.SpellParamA, record.SpellParamB, record.SpellParamC, record.SpellParamD, record.SpellParamE)
                 ElseIf record.ObjectClass = E_ObjectClass.OT_Effect Then
                     AddEffectObject(CType(record.ModelType, E_EffectTypes), x, z, 0, 0, 0)

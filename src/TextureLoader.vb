@@ -19,8 +19,7 @@ Module TextureLoader
     End Sub
     Function GetTextureId(ByVal t As String) As Integer
 
-        Dim retval As Integer = -1
-        retval = EngineContext.Globals.GetTex(t)
+        Dim retval As Integer = EngineContext.Globals.GetTex(t)
         ' A failed lookup returns -1 and is turned into 0, so callers never receive -1.
         If retval = -1 Then
             Return 0

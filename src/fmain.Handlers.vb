@@ -366,7 +366,7 @@ Partial Public Class fmain
     Private Sub FlagGeneralObjectSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles addTriggerButton.Click
         ' AndAlso order matters. The -1 check must come first so Objects is never indexed with
         ' -1, and destroyed entries are skipped before their class and type are read.
-        If ObjectManager.Selection.ObjectIndex <> -1 AndAlso Not GameWorld.Objects(ObjectManager.Selection.ObjectIndex).IsFree AndAlso (GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ObjectClass = ObjectManager.E_ObjectClass.OT_General And GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ModelType = 6) Then
+        If ObjectManager.Selection.ObjectIndex <> -1 AndAlso Not GameWorld.Objects(ObjectManager.Selection.ObjectIndex).IsFree AndAlso (GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ObjectClass = ObjectManager.E_ObjectClass.OT_General And GameWorld.Objects(ObjectManager.Selection.ObjectIndex).ModelType = ObjectManager.E_GeneralTypes.Trigger) Then
             InputHandler.IsSelectingMesh = True
         End If
     End Sub
