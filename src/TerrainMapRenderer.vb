@@ -12,7 +12,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
     Private keptObjects As Integer()
     Private keptCount As Integer
     ''' <summary>
-    ''' Selects both the outline RenderMapImages draws and the axes RotateTerrain mirrors.
+    ''' Selects both the outline RenderMapImages draws and the axes MirrorTerrain mirrors.
     ''' </summary>
     Public MapMode As ToolMode
 
@@ -21,7 +21,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
 
     ''' <summary>
     ''' Rebuilds both 128×128 map bitmaps from GameWorld.HeightMap; previewImage also gets a red
-    ''' outline of the region RotateTerrain copies for the current MapMode.
+    ''' outline of the region MirrorTerrain copies for the current MapMode.
     ''' </summary>
     Public Sub RenderMapImages()
         ' The bitmaps of the last call are disposed once the boxes show the new ones.
@@ -92,7 +92,7 @@ Partial Public NotInheritable Class TerrainMapRenderer
     ''' Mirrors the low half of the map onto the high half for MirrorX, MirrorZ or both. Any other
     ''' MapMode changes nothing but still refreshes the images and landscape.
     ''' </summary>
-    Public Sub RotateTerrain()
+    Public Sub MirrorTerrain()
         Dim lastKept As Integer
         Try
             ' The kept list is rebuilt on every call, so it never carries indices from an earlier

@@ -251,7 +251,7 @@ Partial Public Class fmain
     End Sub
 
     Private Sub ApplySymmetryClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles doSymButton.Click
-        TextureLoader.MapRenderer.RotateTerrain()
+        TextureLoader.MapRenderer.MirrorTerrain()
     End Sub
 
     Private Sub LoadScriptFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
