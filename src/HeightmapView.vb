@@ -9,10 +9,9 @@ Public NotInheritable Class HeightmapView
     ''' </summary>
     Private Map(127, 127) As Short  'Map
 
-    Private selWidth, selHeight As Integer
     Private mapBitmap As System.Drawing.Bitmap = New System.Drawing.Bitmap(128, 128)
     ''' <summary>
-    ''' 0 while Mit is (selWidth+1) by (selHeight+1); 1 after Rotate has swapped its dimensions.
+    ''' 0 while Mit has the layout it was copied in; 1 after Rotate has swapped its dimensions.
     ''' </summary>
     Private TileSetFlip As Integer
 
@@ -63,11 +62,9 @@ Public NotInheritable Class HeightmapView
     'Reading a Box of Tiles
     'Variables stored internally
     Sub CopySelection(ByVal x As Integer, ByVal y As Integer, ByVal ox As Integer, ByVal oy As Integer)
-        ' Corners are inclusive: x = 10 and ox = 19 give 10 columns and selWidth = 9.
+        ' Corners are inclusive: x = 10 and ox = 19 give 10 columns, upper bound 9.
         ReDim Mit((ox - x), (oy - y))
         Dim sf As System.Drawing.Bitmap = New System.Drawing.Bitmap((ox - x) + 1, (oy - y) + 1)
-        selWidth = ox - x
-        selHeight = oy - y
         TileSetFlip = 0
         Dim f As Integer
         Dim px As Integer 'pixel left right coordinates
@@ -89,8 +86,6 @@ Public NotInheritable Class HeightmapView
     End Sub
 
     Sub ClearSelection(ByVal x As Integer, ByVal y As Integer, ByVal ox As Integer, ByVal oy As Integer)
-        selWidth = ox - x
-        selHeight = oy - y
         Dim px As Integer 'pixel left right coordinates
         Dim py As Integer 'pixel up down coordinates
         For px = 0 To (ox - x)
