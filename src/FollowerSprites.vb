@@ -83,8 +83,8 @@ Module FollowerSprites
         End If
         ' Tiles are 16 world units apart and x is mirrored from the land width. For xt = 2, yt = 3
         ' the billboard stands at x = width - 52, z = 106, on the ground there.
-        GameWorld.Objects(t).Mesh = EngineContext.Scene.CreateBillboard(o, GameWorld.Land.GetLandRealWidth - 20 - xt * 16 _
-                               , GameWorld.Land.GetHeight(GameWorld.Land.GetLandRealWidth - 20 - xt * 16, yt * 16 + 58), yt * 16 + 58, 64, 64, "Follower" + CStr(t))
+        Dim x As Single = GameWorld.Land.GetLandRealWidth - 20 - xt * 16, z As Single = yt * 16 + 58
+        GameWorld.Objects(t).Mesh = EngineContext.Scene.CreateBillboard(o, x, GameWorld.Land.GetHeight(x, z), z, 64, 64, "Follower" + CStr(t))
         GameWorld.Objects(t).Mesh.SetLightingMode(CONST_TV_LIGHTINGMODE.TV_LIGHTING_NORMAL)
         GameWorld.Objects(t).Mesh.SetCullMode(CONST_TV_CULLING.TV_BACK_CULL)
         GameWorld.Objects(t).Owner = newowner
